@@ -1,0 +1,137 @@
+Imports ISH.PlugInLib
+Imports ISH.XMLStructure
+Imports ISH.ISH2DEngine.ISHGraphObjects
+Imports ISH.ISH2DEngine.ISHDocuments
+Imports ISH.ISHCollections
+Imports WeifenLuo.WinFormsUI.Docking
+Imports System.Windows.Forms
+Imports ISH.Search
+
+
+''' <summary>
+''' Plug-in with no form, menu or dock content; its only effect is registering the inventory search
+''' provider.
+''' </summary>
+<PlugInInfoAttribute("Immobilienberichte_Service", False, "Immobilienberichte Service.", True), SecurityInfo({"ImmoReports"})>
+Public Class ImmoRepMain_Service
+
+    Implements ISH.PlugInLib.IPlugIn
+
+
+    ''' <summary>
+    ''' The provider is registered as soon as the plug-in object is created, before InitializePlugIn
+    ''' runs.
+    ''' </summary>
+    Public Sub New()
+        RegisterSearchProvider()
+    End Sub
+
+    ''' <summary>
+    ''' Registers only when a plug-in manager exists and no shared provider instance is set yet, so
+    ''' a second plug-in object cannot add a second provider under a new Id. The data source is the
+    ''' active project's default at that moment.
+    ''' </summary>
+    Private Sub RegisterSearchProvider()
+        If ISH.PlugInLib.PlugInManager.Instance IsNot Nothing Then
+            If VeldezaInvSearchProvider.Instance Is Nothing Then
+                VeldezaInvSearchProvider.Instance = New VeldezaInvSearchProvider(XMLProject.ActiveProject.DefaultDataSource)
+                ISH.PlugInLib.PlugInManager.Instance.SearchProviders.Add(VeldezaInvSearchProvider.Instance.Id, VeldezaInvSearchProvider.Instance)
+            End If
+        End If
+    End Sub
+
+
+    ''' <summary>
+    ''' Returns True without further setup; all work happens in the constructor.
+    ''' </summary>
+    Public Function InitializePlugIn(GraphDoc As ISH.ISH2DEngine.ISHDocuments.ISHGDocument, CurrXMLDoc As ISH.XMLStructure.XMLDocument.XMLDoc) As Boolean Implements ISH.PlugInLib.IPlugIn.InitializePlugIn
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Form, menu and docking properties return Nothing and discard assigned values.
+    ''' </summary>
+    Public Property [ContainerForm] As System.Windows.Forms.Form Implements ISH.PlugInLib.IPlugIn.ContainerForm
+        Get
+            Return Nothing
+        End Get
+        Set(ByVal value As System.Windows.Forms.Form)
+
+        End Set
+    End Property
+
+    Public Property [ContainerFormMenu] As System.Windows.Forms.MenuStrip Implements ISH.PlugInLib.IPlugIn.ContainerFormMenu
+        Get
+            Return Nothing
+        End Get
+        Set(ByVal value As System.Windows.Forms.MenuStrip)
+
+        End Set
+    End Property
+
+    Public Property [DockingForm] As WeifenLuo.WinFormsUI.Docking.IDockContent Implements ISH.PlugInLib.IPlugIn.DockingForm
+        Get
+            Return Nothing
+        End Get
+        Set(ByVal value As WeifenLuo.WinFormsUI.Docking.IDockContent)
+
+        End Set
+    End Property
+    ''' <summary>
+    ''' Returns Nothing; registration uses the shared PlugInManager.Instance instead.
+    ''' </summary>
+    Public Property [PlugInManager] As ISH.PlugInLib.PlugInManager Implements ISH.PlugInLib.IPlugIn.PlugInManager
+        Get
+            Return Nothing
+        End Get
+        Set(ByVal value As ISH.PlugInLib.PlugInManager)
+
+        End Set
+    End Property
+    Public Event PlugInClosed As ISH.PlugInLib.PlugInClosedHandler Implements ISH.PlugInLib.IPlugIn.PlugInClosed
+    Public Event PlugInError As ISH.PlugInLib.PlugInErrorHandler Implements ISH.PlugInLib.IPlugIn.PlugInError
+
+    Public Sub CollectedDataChanged(sender As Object) Implements ISH.PlugInLib.IPlugIn.CollectedDataChanged
+
+    End Sub
+
+    Public Sub GraphDocChanged(GraphDoc As ISH.ISH2DEngine.ISHDocuments.ISHGDocument) Implements ISH.PlugInLib.IPlugIn.GraphDocChanged
+
+    End Sub
+
+    Public Sub InitializeContainerForm() Implements ISH.PlugInLib.IPlugIn.InitializeContainerForm
+
+    End Sub
+
+    Public Sub PublishInformation(Receiver As String, Sender As String, Key As String, Data As Object) Implements ISH.PlugInLib.IPlugIn.PublishInformation
+
+    End Sub
+
+    Public Sub SelectedGraphElementsChanged(Elements As ISH.ISHCollections.ISHHashArrayList) Implements ISH.PlugInLib.IPlugIn.SelectedGraphElementsChanged
+
+    End Sub
+
+    Public Sub UpgradeElementProperties(BaseElement As ISH.ISH2DEngine.ISHGraphObjects.ISHGBase, Values As ISH.XMLStructure.ISHTypeDescriptor) Implements ISH.PlugInLib.IPlugIn.UpgradeElementProperties
+
+    End Sub
+
+    Public Sub UpgradeTypeDescriptorBeforSelect(SelectedObject As ISH.XMLStructure.ISHTypeDescriptor) Implements ISH.PlugInLib.IPlugIn.UpgradeTypeDescriptorBeforSelect
+
+    End Sub
+
+    Public Sub XMLDocChanged(CurrXMLDoc As ISH.XMLStructure.XMLDocument.XMLDoc) Implements ISH.PlugInLib.IPlugIn.XMLDocChanged
+
+    End Sub
+
+    Public Function QueryInformation(Key As String, Queried As String, sender As String) As Object Implements ISH.PlugInLib.IPlugIn.QueryInformation
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Returns True; the shared provider instance and its registration are left as they are.
+    ''' </summary>
+    Public Function ShutDownPlugIn() As Boolean Implements ISH.PlugInLib.IPlugIn.ShutDownPlugIn
+        Return True
+    End Function
+
+End Class
