@@ -1,11 +1,11 @@
-Imports ISH.PlugInLib
-Imports ISH.XMLStructure
-Imports ISH.ISH2DEngine.ISHGraphObjects
-Imports ISH.ISH2DEngine.ISHDocuments
-Imports ISH.ISHCollections
+Imports TORTERIO.PlugInLib
+Imports TORTERIO.XMLStructure
+Imports TORTERIO.TORTERIO2DEngine.TORTERIOGraphObjects
+Imports TORTERIO.TORTERIO2DEngine.TORTERIODocuments
+Imports TORTERIO.TORTERIOCollections
 Imports WeifenLuo.WinFormsUI.Docking
 Imports System.Windows.Forms
-Imports ISH.Search
+Imports TORTERIO.Search
 
 
 ''' <summary>
@@ -15,7 +15,7 @@ Imports ISH.Search
 <PlugInInfoAttribute("Immobilienberichte_Service", False, "Immobilienberichte Service.", True), SecurityInfo({"ImmoReports"})>
 Public Class ImmoRepMain_Service
 
-    Implements ISH.PlugInLib.IPlugIn
+    Implements TORTERIO.PlugInLib.IPlugIn
 
 
     ''' <summary>
@@ -32,10 +32,10 @@ Public Class ImmoRepMain_Service
     ''' active project's default at that moment.
     ''' </summary>
     Private Sub RegisterSearchProvider()
-        If ISH.PlugInLib.PlugInManager.Instance IsNot Nothing Then
+        If TORTERIO.PlugInLib.PlugInManager.Instance IsNot Nothing Then
             If VeldezaInvSearchProvider.Instance Is Nothing Then
                 VeldezaInvSearchProvider.Instance = New VeldezaInvSearchProvider(XMLProject.ActiveProject.DefaultDataSource)
-                ISH.PlugInLib.PlugInManager.Instance.SearchProviders.Add(VeldezaInvSearchProvider.Instance.Id, VeldezaInvSearchProvider.Instance)
+                TORTERIO.PlugInLib.PlugInManager.Instance.SearchProviders.Add(VeldezaInvSearchProvider.Instance.Id, VeldezaInvSearchProvider.Instance)
             End If
         End If
     End Sub
@@ -44,14 +44,14 @@ Public Class ImmoRepMain_Service
     ''' <summary>
     ''' Returns True without further setup; all work happens in the constructor.
     ''' </summary>
-    Public Function InitializePlugIn(GraphDoc As ISH.ISH2DEngine.ISHDocuments.ISHGDocument, CurrXMLDoc As ISH.XMLStructure.XMLDocument.XMLDoc) As Boolean Implements ISH.PlugInLib.IPlugIn.InitializePlugIn
+    Public Function InitializePlugIn(GraphDoc As TORTERIO.TORTERIO2DEngine.TORTERIODocuments.ISHGDocument, CurrXMLDoc As TORTERIO.XMLStructure.XMLDocument.XMLDoc) As Boolean Implements TORTERIO.PlugInLib.IPlugIn.InitializePlugIn
         Return True
     End Function
 
     ''' <summary>
     ''' Form, menu and docking properties return Nothing and discard assigned values.
     ''' </summary>
-    Public Property [ContainerForm] As System.Windows.Forms.Form Implements ISH.PlugInLib.IPlugIn.ContainerForm
+    Public Property [ContainerForm] As System.Windows.Forms.Form Implements TORTERIO.PlugInLib.IPlugIn.ContainerForm
         Get
             Return Nothing
         End Get
@@ -60,7 +60,7 @@ Public Class ImmoRepMain_Service
         End Set
     End Property
 
-    Public Property [ContainerFormMenu] As System.Windows.Forms.MenuStrip Implements ISH.PlugInLib.IPlugIn.ContainerFormMenu
+    Public Property [ContainerFormMenu] As System.Windows.Forms.MenuStrip Implements TORTERIO.PlugInLib.IPlugIn.ContainerFormMenu
         Get
             Return Nothing
         End Get
@@ -69,7 +69,7 @@ Public Class ImmoRepMain_Service
         End Set
     End Property
 
-    Public Property [DockingForm] As WeifenLuo.WinFormsUI.Docking.IDockContent Implements ISH.PlugInLib.IPlugIn.DockingForm
+    Public Property [DockingForm] As WeifenLuo.WinFormsUI.Docking.IDockContent Implements TORTERIO.PlugInLib.IPlugIn.DockingForm
         Get
             Return Nothing
         End Get
@@ -80,57 +80,57 @@ Public Class ImmoRepMain_Service
     ''' <summary>
     ''' Returns Nothing; registration uses the shared PlugInManager.Instance instead.
     ''' </summary>
-    Public Property [PlugInManager] As ISH.PlugInLib.PlugInManager Implements ISH.PlugInLib.IPlugIn.PlugInManager
+    Public Property [PlugInManager] As TORTERIO.PlugInLib.PlugInManager Implements TORTERIO.PlugInLib.IPlugIn.PlugInManager
         Get
             Return Nothing
         End Get
-        Set(ByVal value As ISH.PlugInLib.PlugInManager)
+        Set(ByVal value As TORTERIO.PlugInLib.PlugInManager)
 
         End Set
     End Property
-    Public Event PlugInClosed As ISH.PlugInLib.PlugInClosedHandler Implements ISH.PlugInLib.IPlugIn.PlugInClosed
-    Public Event PlugInError As ISH.PlugInLib.PlugInErrorHandler Implements ISH.PlugInLib.IPlugIn.PlugInError
+    Public Event PlugInClosed As TORTERIO.PlugInLib.PlugInClosedHandler Implements TORTERIO.PlugInLib.IPlugIn.PlugInClosed
+    Public Event PlugInError As TORTERIO.PlugInLib.PlugInErrorHandler Implements TORTERIO.PlugInLib.IPlugIn.PlugInError
 
-    Public Sub CollectedDataChanged(sender As Object) Implements ISH.PlugInLib.IPlugIn.CollectedDataChanged
-
-    End Sub
-
-    Public Sub GraphDocChanged(GraphDoc As ISH.ISH2DEngine.ISHDocuments.ISHGDocument) Implements ISH.PlugInLib.IPlugIn.GraphDocChanged
+    Public Sub CollectedDataChanged(sender As Object) Implements TORTERIO.PlugInLib.IPlugIn.CollectedDataChanged
 
     End Sub
 
-    Public Sub InitializeContainerForm() Implements ISH.PlugInLib.IPlugIn.InitializeContainerForm
+    Public Sub GraphDocChanged(GraphDoc As TORTERIO.TORTERIO2DEngine.TORTERIODocuments.ISHGDocument) Implements TORTERIO.PlugInLib.IPlugIn.GraphDocChanged
 
     End Sub
 
-    Public Sub PublishInformation(Receiver As String, Sender As String, Key As String, Data As Object) Implements ISH.PlugInLib.IPlugIn.PublishInformation
+    Public Sub InitializeContainerForm() Implements TORTERIO.PlugInLib.IPlugIn.InitializeContainerForm
 
     End Sub
 
-    Public Sub SelectedGraphElementsChanged(Elements As ISH.ISHCollections.ISHHashArrayList) Implements ISH.PlugInLib.IPlugIn.SelectedGraphElementsChanged
+    Public Sub PublishInformation(Receiver As String, Sender As String, Key As String, Data As Object) Implements TORTERIO.PlugInLib.IPlugIn.PublishInformation
 
     End Sub
 
-    Public Sub UpgradeElementProperties(BaseElement As ISH.ISH2DEngine.ISHGraphObjects.ISHGBase, Values As ISH.XMLStructure.ISHTypeDescriptor) Implements ISH.PlugInLib.IPlugIn.UpgradeElementProperties
+    Public Sub SelectedGraphElementsChanged(Elements As TORTERIO.TORTERIOCollections.TORTERIOHashArrayList) Implements TORTERIO.PlugInLib.IPlugIn.SelectedGraphElementsChanged
 
     End Sub
 
-    Public Sub UpgradeTypeDescriptorBeforSelect(SelectedObject As ISH.XMLStructure.ISHTypeDescriptor) Implements ISH.PlugInLib.IPlugIn.UpgradeTypeDescriptorBeforSelect
+    Public Sub UpgradeElementProperties(BaseElement As TORTERIO.TORTERIO2DEngine.TORTERIOGraphObjects.ISHGBase, Values As TORTERIO.XMLStructure.TORTERIOTypeDescriptor) Implements TORTERIO.PlugInLib.IPlugIn.UpgradeElementProperties
 
     End Sub
 
-    Public Sub XMLDocChanged(CurrXMLDoc As ISH.XMLStructure.XMLDocument.XMLDoc) Implements ISH.PlugInLib.IPlugIn.XMLDocChanged
+    Public Sub UpgradeTypeDescriptorBeforSelect(SelectedObject As TORTERIO.XMLStructure.TORTERIOTypeDescriptor) Implements TORTERIO.PlugInLib.IPlugIn.UpgradeTypeDescriptorBeforSelect
 
     End Sub
 
-    Public Function QueryInformation(Key As String, Queried As String, sender As String) As Object Implements ISH.PlugInLib.IPlugIn.QueryInformation
+    Public Sub XMLDocChanged(CurrXMLDoc As TORTERIO.XMLStructure.XMLDocument.XMLDoc) Implements TORTERIO.PlugInLib.IPlugIn.XMLDocChanged
+
+    End Sub
+
+    Public Function QueryInformation(Key As String, Queried As String, sender As String) As Object Implements TORTERIO.PlugInLib.IPlugIn.QueryInformation
         Return Nothing
     End Function
 
     ''' <summary>
     ''' Returns True; the shared provider instance and its registration are left as they are.
     ''' </summary>
-    Public Function ShutDownPlugIn() As Boolean Implements ISH.PlugInLib.IPlugIn.ShutDownPlugIn
+    Public Function ShutDownPlugIn() As Boolean Implements TORTERIO.PlugInLib.IPlugIn.ShutDownPlugIn
         Return True
     End Function
 

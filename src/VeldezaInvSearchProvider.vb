@@ -1,6 +1,6 @@
-Imports ISH.XMLStructure
-Imports ISH.PM.Runtime.ClientInterface
-Imports ISH.Search
+Imports TORTERIO.XMLStructure
+Imports TORTERIO.PM.Runtime.ClientInterface
+Imports TORTERIO.Search
 
 ''' <summary>
 ''' Search over inventory records. Rows are filtered by read rights and marked when a task exists.
@@ -29,13 +29,13 @@ Public Class VeldezaInvSearchProvider
             m_Instance = Value
         End Set
     End Property
-    Private m_ds As ISHDataSource
+    Private m_ds As TORTERIODataSource
 
     ''' <summary>
     ''' Each instance gets a new Guid as Id. The sort, item and title column names must match the
     ''' columns returned by Dblayer.GetSearchProviderData.
     ''' </summary>
-    Public Sub New(ByVal ds As ISHDataSource)
+    Public Sub New(ByVal ds As TORTERIODataSource)
         m_Id = System.Guid.NewGuid
         m_ds = ds
         m_Name = "VeldezaInvSearchProvider"
@@ -73,9 +73,9 @@ Public Class VeldezaInvSearchProvider
         Dim SearchParameter8 As New SearchParameter("BEZ", "Objektbezeichnung", GetType(String), "", True)
         m_Parameters.Add(SearchParameter8)
 
-        Dim SearchParameter2 As New SearchParameter(PMTaskTask, "Aufforderung", GetType(Boolean), Nothing, ISH.SearchTypeEnum.ComboBox)
+        Dim SearchParameter2 As New SearchParameter(PMTaskTask, "Aufforderung", GetType(Boolean), Nothing, TORTERIO.SearchTypeEnum.ComboBox)
         ' Abschluss is compared through isnull(ABSCHLUSS,0), so a missing value matches as 0.
-        Dim SearchParameter3 As New SearchParameter("ABSCHLUSS", "Abschluss", GetType(Boolean), Nothing, ISH.SearchTypeEnum.ComboBox, "isnull(ABSCHLUSS,0)")
+        Dim SearchParameter3 As New SearchParameter("ABSCHLUSS", "Abschluss", GetType(Boolean), Nothing, TORTERIO.SearchTypeEnum.ComboBox, "isnull(ABSCHLUSS,0)")
 
         SearchParameter2.SQLOperand = ISearchParameter.Operand.ISH_Gleich
         SearchParameter3.SQLOperand = ISearchParameter.Operand.ISH_Gleich
@@ -88,9 +88,9 @@ Public Class VeldezaInvSearchProvider
         Try
             Dim result As New SearchResult
             Dim whereString As String = ""
-            Dim allowedtoread As LROOESecurityPolicy
+            Dim allowedtoread As DRARALIOSecurityPolicy
             ' Version mit PlugIn Security
-            allowedtoread = LROOESecurityProvider.GetInheritedSecPolicy("ImmoReports")
+            allowedtoread = DRARALIOSecurityProvider.GetInheritedSecPolicy("ImmoReports")
             Dim pmAufgabe As Integer = -1
 
             ' Without read rights, an empty result is returned rather than Nothing.
@@ -109,7 +109,7 @@ Public Class VeldezaInvSearchProvider
                         If allowedtoread.AllowRead Then
                             For Each row As DataRow In dt.Rows
                                 Try
-                                    Dim relAuthobject As LROOESecurityPolicy = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend("ImmoReports", row("LIEGID"))
+                                    Dim relAuthobject As DRARALIOSecurityPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend("ImmoReports", row("LIEGID"))
                                     If relAuthobject.AllowRead = False Then
                                         removers.Add(row)
                                     End If
@@ -128,7 +128,7 @@ Public Class VeldezaInvSearchProvider
                     'zusätzliche Filterung aufgrund PM/Inventarisierung
                     ' Inventarisierung nur in PM
                     removers = New ArrayList
-                    Dim pmTable As DataTable = ISH.PM.Runtime.ClientInterface.PMClient.GetTasks(m_ds, PMTaskRange, PMTaskTask)
+                    Dim pmTable As DataTable = TORTERIO.PM.Runtime.ClientInterface.PMClient.GetTasks(m_ds, PMTaskRange, PMTaskTask)
                     For Each liegRow As DataRow In dt.Rows
                         ' Rows without LIEGID are always dropped.
                         If IsDBNull(liegRow("LIEGID")) Then

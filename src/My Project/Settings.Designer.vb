@@ -1,0 +1,36 @@
+Option Strict On
+Option Explicit On
+
+Namespace My
+
+    ''' <summary>The project's settings; the host program's config may override them.</summary>
+    Partial Friend NotInheritable Class MySettings
+        Inherits Global.System.Configuration.ApplicationSettingsBase
+
+        Private Shared defaultInstance As MySettings = CType(Global.System.Configuration.ApplicationSettingsBase.Synchronized(New MySettings()), MySettings)
+
+        Public Shared ReadOnly Property [Default]() As MySettings
+            Get
+                Return defaultInstance
+            End Get
+        End Property
+
+        ''' <summary>The name of the active project's data source that holds the inventory.</summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("VELDEZA")>
+        Public ReadOnly Property DataSource() As String
+            Get
+                Return CType(Me("DataSource"), String)
+            End Get
+        End Property
+    End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
+    Friend Module MySettingsProperty
+        Friend ReadOnly Property Settings() As Global.GarlaRen.My.MySettings
+            Get
+                Return Global.GarlaRen.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace
