@@ -16,5 +16,5 @@ psql_admin "-tc \"select 1 from pg_roles where rolname='garlaren'\"" | grep -q 1
 psql_admin "-tc \"select 1 from pg_database where datname='$db'\"" | grep -q 1 ||
     psql_admin "-c \"create database $db owner garlaren\""
 for f in stubs/host.sql src/schema.sql; do
-    PGPASSWORD=garlaren psql -v ON_ERROR_STOP=1 -q -h localhost -U garlaren -d "$db" -f "$here/$f"
+    PGPASSWORD=garlaren PGOPTIONS="-c client_min_messages=warning" psql -v ON_ERROR_STOP=1 -q -h localhost -U garlaren -d "$db" -f "$here/$f"
 done
