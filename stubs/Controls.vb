@@ -4,6 +4,39 @@ Namespace TORTERIO
 
     Public Class TORTERIO_DataGridView
         Inherits DataGridView
+
+        ''' <summary>Mono puts a cell assigned to row.Cells(name) in front of the old cell instead
+        ''' of replacing it; the old cell is taken out here, as on Windows.</summary>
+        Protected Overrides Sub OnDataBindingComplete(e As DataGridViewBindingCompleteEventArgs)
+            For Each row As DataGridViewRow In Rows
+                RemoveHandler row.Cells.CollectionChanged, AddressOf CellsChanged
+                AddHandler row.Cells.CollectionChanged, AddressOf CellsChanged
+            Next
+            MyBase.OnDataBindingComplete(e)
+        End Sub
+
+        ''' <summary>Mono's check box cell shows and toggles Boolean values only; a number column
+        ''' (0 or not) shows as on Windows through this cell.</summary>
+        Protected Overrides Sub OnColumnAdded(e As DataGridViewColumnEventArgs)
+            If TypeOf e.Column Is DataGridViewCheckBoxColumn Then e.Column.CellTemplate = New NumberCheckBoxCell
+            MyBase.OnColumnAdded(e)
+        End Sub
+
+        Private Class NumberCheckBoxCell
+            Inherits DataGridViewCheckBoxCell
+
+            Protected Overrides Function GetValue(rowIndex As Integer) As Object
+                Dim value As Object = MyBase.GetValue(rowIndex)
+                Return If(TypeOf value Is Integer, CInt(value) <> 0, value)
+            End Function
+        End Class
+
+        Private Sub CellsChanged(sender As Object, e As ComponentModel.CollectionChangeEventArgs)
+            Dim cells As DataGridViewCellCollection = DirectCast(sender, DataGridViewCellCollection)
+            If e.Action = ComponentModel.CollectionChangeAction.Add AndAlso cells.Count > Columns.Count Then
+                cells.RemoveAt(DirectCast(e.Element, DataGridViewCell).ColumnIndex + 1)
+            End If
+        End Sub
     End Class
 
     ''' <summary>A date column; the host's calendar editor is a plain text editor here.</summary>
