@@ -6,7 +6,7 @@ Imports TORTERIO.XMLStructure
 
 ''' <summary>
 ''' Sets up what the example host sets up, on the test database (see tests/run.sh), and empties its
-''' tables; the helpers open the plug-in as the host does and answer message boxes.
+''' tables; the helpers open the plug-in as the host does and answer message boxes and dialogs.
 ''' </summary>
 Public MustInherit Class TestHost
     Implements IDisposable
@@ -18,6 +18,7 @@ Public MustInherit Class TestHost
     ''' <summary>The texts of the message boxes shown, in order.</summary>
     Protected ReadOnly Messages As New List(Of String)
     Private ReadOnly Answers As New Queue(Of DialogResult)
+    Private ReadOnly DialogActions As New Queue(Of Action(Of Form))
     Private WithEvents BoxTimer As New Timer With {.Interval = 50}
 
     Protected Sub New()
@@ -45,10 +46,14 @@ Public MustInherit Class TestHost
         Dim plugIn As New ImmoRepMain With {.ContainerForm = form, .ContainerFormMenu = menu, .PlugInManager = PlugInManager.Instance, .Dock = DockStyle.Fill}
         form.Controls.Add(plugIn)
         form.Controls.Add(menu)
-        Forms.Add(form)
-        form.Show()
+        Return Show(form, plugIn)
+    End Function
+
+    Protected Function Show(Of T)(Form As Form, Result As T) As T
+        Forms.Add(Form)
+        Form.Show()
         Application.DoEvents()
-        Return plugIn
+        Return Result
     End Function
 
     ''' <summary>The answers, in order, to the next message boxes; a box without one gets OK.</summary>
@@ -58,16 +63,29 @@ Public MustInherit Class TestHost
         Next
     End Sub
 
+    ''' <summary>What to do with the next modal dialog other than a message box.</summary>
+    Protected Sub OnDialog(Of T As Form)(Action As Action(Of T))
+        DialogActions.Enqueue(Sub(f) Action(DirectCast(f, T)))
+    End Sub
+
     Private Sub BoxTimer_Tick(sender As Object, e As EventArgs) Handles BoxTimer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-            If f.GetType.Name = "MessageBoxForm" AndAlso f.Visible Then
+            If Not f.Visible OrElse Not f.Modal Then Continue For
+            If f.GetType.Name = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                 f.DialogResult = If(Answers.Count > 0, Answers.Dequeue, DialogResult.OK)
+            ElseIf DialogActions.Count > 0 Then
+                DialogActions.Dequeue()(f)
             End If
         Next
     End Sub
 
-    Protected Function GridRows(Grid As DataGridView) As List(Of DataRowView)
+    ''' <summary>Calls an event handler of the program, as its control's event would.</summary>
+    Protected Shared Sub Raise(Target As Object, Handler As String, Optional e As EventArgs = Nothing)
+        Target.GetType.GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Target, {Target, If(e, EventArgs.Empty)})
+    End Sub
+
+    Protected Shared Function GridRows(Grid As DataGridView) As List(Of DataRowView)
         Return Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, DataRowView)).ToList
     End Function
 
