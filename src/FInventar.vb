@@ -171,6 +171,7 @@ Public Class FInventar
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         Dim stateChanged As DataRowState
+        BindingContext(m_datatable).EndCurrentEdit()
 
         ' Inserts and deletes go straight to the database and the table is then reloaded. So only
         ' edited grid cells show up as Modified rows here.
@@ -349,6 +350,7 @@ Public Class FInventar
 
     Private Sub SaveAenderungen()
         Try
+            BindingContext(m_datatable).EndCurrentEdit()
             For Each dr As DataRow In m_datatable.Rows
                 Dim stateChanged = dr.RowState
                 Select Case stateChanged

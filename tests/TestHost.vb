@@ -81,8 +81,8 @@ Public MustInherit Class TestHost
     End Sub
 
     ''' <summary>Calls an event handler of the program, as its control's event would.</summary>
-    Protected Shared Sub Raise(Target As Object, Handler As String, Optional e As EventArgs = Nothing)
-        Target.GetType.GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Target, {Target, If(e, EventArgs.Empty)})
+    Protected Shared Sub Raise(Target As Object, Handler As String, Optional e As EventArgs = Nothing, Optional Sender As Object = Nothing)
+        Target.GetType.GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Target, {If(Sender, Target), If(e, EventArgs.Empty)})
     End Sub
 
     Protected Shared Function GridRows(Grid As DataGridView) As List(Of DataRowView)
