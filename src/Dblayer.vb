@@ -13,7 +13,9 @@ Public Class Dblayer
     Public Shared Function GetSearchProviderData(ByVal ds As TORTERIODataSource, ByVal WhereString As String) As DataTable
         Dim sQuery As String = "select * from (" & vbCrLf
         sQuery &= "select uni.rkv_id, liegx.liegid, inv.betriebsinfo, inv.sonstigeinfo, inv.persname, cast(inv.abschluss as int) as abschluss," & vbCrLf
-        sQuery &= "inv.jahr, inv.quartal, cast(inv.leermeldung as int) as leermeldung, inv.schaden, inv.crdat as sortdate," & vbCrLf
+        ' Without a record, the current year and quarter, so that a year or quarter condition keeps
+        ' the row for the provider to place.
+        sQuery &= "isnull(inv.jahr,@jahr) as jahr, isnull(inv.quartal,@quartal) as quartal, cast(inv.leermeldung as int) as leermeldung, inv.schaden, inv.crdat as sortdate," & vbCrLf
         sQuery &= "convert(nvarchar,inv.jahr) + '-' + convert(nvarchar,inv.quartal) + '.Quartal-' + convert(nvarchar,inv.nameid) as name," & vbCrLf
         sQuery &= "liegx.wirtschaftskoerper, obj.bez, liegx.objekttyp," & vbCrLf
         sQuery &= "isnull(lieg.wirtschaftskoerper,'') + isnull(obj.bez,'') + ', ' + ltrim(rtrim(isnull(lieg.strasse,'') + isnull(obj.strasse,'') + ' ' +" & vbCrLf
@@ -28,7 +30,8 @@ Public Class Dblayer
         sQuery &= "left join t_liegenschaft_inventarisierung as inv on inv.liegid=(case when len(uni.rkv_id)=6 then uni.rkv_id + '-000' else uni.rkv_id end)" & vbCrLf
         sQuery &= ") as searchdata"
         If WhereString <> String.Empty Then sQuery &= vbCrLf & "where " & WhereString
-        Return ds.RunQuery(sQuery, ds.GetNewParameter("range", ImmoRepMain.PMTaskRange), ds.GetNewParameter("task", ImmoRepMain.PMTaskTask))
+        Return ds.RunQuery(sQuery, ds.GetNewParameter("range", ImmoRepMain.PMTaskRange), ds.GetNewParameter("task", ImmoRepMain.PMTaskTask),
+                           ds.GetNewParameter("jahr", Now.Year), ds.GetNewParameter("quartal", (Now.Month + 2) \ 3))
     End Function
 
 End Class
