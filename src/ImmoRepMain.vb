@@ -932,9 +932,11 @@ Partial Public Class ImmoRepMain
                 Dim RequestedQuartal As String = SessionObjectSplit(2)
                 Dim SuccessFullSearch As Boolean = False
                 ' A row can only be found while it is in the bound view, so the text and required
-                ' filters are reset first. DoEvents lets the grid rebind before the search.
+                ' filters are reset and the list refilled first. DoEvents lets the grid rebind
+                ' before the search.
                 Me.txtFilter.Text = ""
                 Me.chkRequiredFilter.Checked = False
+                FillList()
                 Application.DoEvents()
                 ' Grid ids carry no "-000" suffix.
                 If RequestedRkvId.EndsWith("-000") Then RequestedRkvId = RequestedRkvId.Substring(0, RequestedRkvId.Length - 4)

@@ -14,7 +14,6 @@ Public MustInherit Class TestHost
     Public Shared ReadOnly ConnectionString As String = If(Environment.GetEnvironmentVariable("GARLAREN_TEST_DB"),
         "Host=localhost;Username=garlaren;Password=garlaren;Database=garlaren_test")
     Protected ReadOnly ds As New TORTERIODataSource(ConnectionString)
-    Protected ReadOnly Forms As New List(Of Form)
     ''' <summary>The texts of the message boxes shown, in order.</summary>
     Protected ReadOnly Messages As New List(Of String)
     Private ReadOnly Answers As New Queue(Of DialogResult)
@@ -28,6 +27,9 @@ Public MustInherit Class TestHost
         XMLProject.ActiveProject = project
         PlugInManager.Instance = New PlugInManager
         DRARALIOSecurityProvider.Policies.Clear()
+        ' The plug-ins of earlier tests no longer listen to the host's shared events.
+        GetType(TORTERIO.SessionService).GetField("SessionValueChangedEvent", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
+        GetType(XMLProject).GetField("ActiveProjectChangedEvent", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
         BoxTimer.Start()
     End Sub
 
@@ -50,7 +52,6 @@ Public MustInherit Class TestHost
     End Function
 
     Protected Function Show(Of T)(Form As Form, Result As T) As T
-        Forms.Add(Form)
         Form.Show()
         Application.DoEvents()
         Return Result
@@ -90,7 +91,7 @@ Public MustInherit Class TestHost
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Forms
+        For Each f In Application.OpenForms.Cast(Of Form).ToList
             f.Dispose()
         Next
         BoxTimer.Dispose()
