@@ -39,9 +39,7 @@ Public Class HostPartsTests
 
     <Fact>
     Public Sub ReportsOfTheSelectedRowsGetTheirIdsRecordsAndStartYear()
-        Dim plugIn = OpenPlugIn()
-        plugIn.chkRequiredFilter.Checked = False
-        Raise(plugIn, "chkRequiredFilter_Click")
+        Dim plugIn = OpenPlugIn(AllRows:=True)
         plugIn.mnuSelectAll.PerformClick()
         Raise(plugIn, "Reports_Click")
         Dim window = ReportWindows.Single

@@ -16,9 +16,7 @@ Public Class ListTests
 
     <Fact>
     Public Sub ListShowsObjekttypStandortAndAufforderung()
-        Dim plugIn = OpenPlugIn()
-        plugIn.chkRequiredFilter.Checked = False
-        Raise(plugIn, "chkRequiredFilter_Click")
+        Dim plugIn = OpenPlugIn(AllRows:=True)
         Dim rows = GridRows(plugIn.dgInv)
         Assert.Equal({"100001", "100001-001", "100002"}, Ids(plugIn))
         Assert.Equal({"Amt", "Amt", "Schule"}, rows.Select(Function(r) CStr(r("objekttyp"))))

@@ -24,16 +24,9 @@ Public Class ProcessTests
         Return plugIn
     End Function
 
-    Private Function OpenAll() As ImmoRepMain
-        Dim plugIn = OpenPlugIn()
-        plugIn.chkRequiredFilter.Checked = False
-        Raise(plugIn, "chkRequiredFilter_Click")
-        Return plugIn
-    End Function
-
     <Fact>
     Public Sub CheckingAufforderungSavesTheTaskAndOneEventForThisQuarter()
-        Dim plugIn = ClickRequired(OpenAll(), "100001")
+        Dim plugIn = ClickRequired(OpenPlugIn(AllRows:=True), "100001")
         Assert.Equal(1L, Scalar("select count(*) from t_pm_task where rkv_id='100001' and range='LIGINV' and task='Required'"))
         Assert.Equal({ThisYear & "-" & ThisQuarter}, OpenEvents("100001"))
         ClickRequired(plugIn, "100001")
@@ -48,7 +41,7 @@ Public Class ProcessTests
     Public Sub NoEventWhenThisQuarterIsClosedOrHasOne()
         Sql($"insert into t_liegenschaft_inventarisierung(liegid,jahr,quartal,nameid,abschluss) values ('100001-000',{ThisYear},{ThisQuarter},1,1)")
         PMClient.CreateEvent(ds, "ImmoReports", "Submission", "100002", New VELDEZAInvEingabe("100002", ThisYear, ThisQuarter, False), 1)
-        ClickRequired(ClickRequired(OpenAll(), "100001"), "100002")
+        ClickRequired(ClickRequired(OpenPlugIn(AllRows:=True), "100001"), "100002")
         Assert.Empty(OpenEvents("100001"))
         Assert.Single(OpenEvents("100002"))
         Assert.True(ImmoRepMain.SubmissionClosed(ds, "100001", ThisYear, ThisQuarter))

@@ -41,14 +41,20 @@ Public MustInherit Class TestHost
         Return ds.GetValue(Query)
     End Function
 
-    ''' <summary>Opens ImmoRepMain in a container form with a menu strip, as the example host does.</summary>
-    Protected Function OpenPlugIn() As ImmoRepMain
+    ''' <summary>Opens ImmoRepMain in a container form with a menu strip, as the example host does;
+    ''' with AllRows, the user then unchecks "Aufforderung vorhanden".</summary>
+    Protected Function OpenPlugIn(Optional AllRows As Boolean = False) As ImmoRepMain
         Dim form As New Form With {.Size = New Size(1000, 700)}
         Dim menu As New MenuStrip
         Dim plugIn As New ImmoRepMain With {.ContainerForm = form, .ContainerFormMenu = menu, .PlugInManager = PlugInManager.Instance, .Dock = DockStyle.Fill}
         form.Controls.Add(plugIn)
         form.Controls.Add(menu)
-        Return Show(form, plugIn)
+        Show(form, plugIn)
+        If AllRows Then
+            plugIn.chkRequiredFilter.Checked = False
+            Raise(plugIn, "chkRequiredFilter_Click")
+        End If
+        Return plugIn
     End Function
 
     Protected Function Show(Of T)(Form As Form, Result As T) As T
