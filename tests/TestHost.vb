@@ -11,9 +11,7 @@ Imports TORTERIO.XMLStructure
 Public MustInherit Class TestHost
     Implements IDisposable
 
-    Public Shared ReadOnly ConnectionString As String = If(Environment.GetEnvironmentVariable("GARLAREN_TEST_DB"),
-        "Host=localhost;Username=garlaren;Password=garlaren;Database=garlaren_test")
-    Protected ReadOnly ds As New TORTERIODataSource(ConnectionString)
+    Protected ReadOnly ds As New TORTERIODataSource("Host=localhost;Username=garlaren;Password=garlaren;Database=garlaren_test")
     ''' <summary>The texts of the message boxes shown, in order.</summary>
     Protected ReadOnly Messages As New List(Of String)
     Private ReadOnly Answers As New Queue(Of DialogResult)
