@@ -8,9 +8,6 @@ Namespace TORTERIO.PM.Runtime.ClientInterface
 
     Public Class PMEvent
         Public Property EventId As Integer
-        Public Property PlugIn As String
-        Public Property Name As String
-        Public Property RKVId As String
     End Class
 
     Public Class PMClient
@@ -54,7 +51,7 @@ Namespace TORTERIO.PM.Runtime.ClientInterface
             Dim result As New Dictionary(Of String, PMEvent)
             For Each r As DataRow In ds.RunQuery("select id from t_pm_event where plugin=@plugin and name=@name and rkv_id=@rkvid and aborted=0 order by id",
                                                  ds.GetNewParameter("plugin", PlugIn), ds.GetNewParameter("name", Name), ds.GetNewParameter("rkvid", RKVId)).Rows
-                result.Add(r("id").ToString, New PMEvent With {.EventId = r("id"), .PlugIn = PlugIn, .Name = Name, .RKVId = RKVId})
+                result.Add(r("id").ToString, New PMEvent With {.EventId = r("id")})
             Next
             Return result
         End Function

@@ -65,26 +65,19 @@ Namespace TORTERIO.PlugInLib
     <AttributeUsage(AttributeTargets.Class)>
     Public Class PlugInInfoAttribute
         Inherits Attribute
-        Public ReadOnly Name As String
-        Public ReadOnly Description As String
 
         Public Sub New(Name As String, Dockable As Boolean, Description As String, NoUI As Boolean)
-            Me.Name = Name
-            Me.Description = Description
         End Sub
 
         Public Sub New(Name As String, Dockable As Boolean, Description As String, NoUI As Boolean, MenuPath As String, ShowInMenu As Boolean)
-            Me.New(Name, Dockable, Description, NoUI)
         End Sub
     End Class
 
     <AttributeUsage(AttributeTargets.Class)>
     Public Class SecurityInfoAttribute
         Inherits Attribute
-        Public ReadOnly Names As String()
 
         Public Sub New(Names As String())
-            Me.Names = Names
         End Sub
     End Class
 

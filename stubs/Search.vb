@@ -33,34 +33,28 @@ Namespace TORTERIO.Search
         Implements ISearchParameter
 
         Public ReadOnly Property Name As String Implements ISearchParameter.Name
-        Public ReadOnly Property Caption As String
         Public ReadOnly Property DataType As Type Implements ISearchParameter.DataType
         Public ReadOnly Property DataAccess As ISearchParameter.Dataxs Implements ISearchParameter.DataAccess
         Public ReadOnly Property FieldName As String Implements ISearchParameter.FieldName
-        Public ReadOnly Property Hint As String
-        Public ReadOnly Property Visible As Boolean
-        Public ReadOnly Property SearchType As SearchTypeEnum = SearchTypeEnum.TextBox
         Public Property SQLOperand As ISearchParameter.Operand Implements ISearchParameter.SQLOperand
         Public Property Value As Object Implements ISearchParameter.Value
 
+        ''' <summary>The host's search form shows the caption, hint and search type; they are not
+        ''' kept here.</summary>
         Public Sub New(Name As String, Caption As String, DataType As Type, Value As Object, Visible As Boolean)
             Me.Name = Name
-            Me.Caption = Caption
             Me.DataType = DataType
             Me.Value = Value
-            Me.Visible = Visible
         End Sub
 
         Public Sub New(Name As String, Caption As String, DataType As Type, DataAccess As ISearchParameter.Dataxs, Hint As String, Visible As Boolean, FieldName As String)
             Me.New(Name, Caption, DataType, Nothing, Visible)
             Me.DataAccess = DataAccess
-            Me.Hint = Hint
             Me.FieldName = FieldName
         End Sub
 
         Public Sub New(Name As String, Caption As String, DataType As Type, Value As Object, SearchType As SearchTypeEnum)
             Me.New(Name, Caption, DataType, Value, True)
-            Me.SearchType = SearchType
         End Sub
 
         Public Sub New(Name As String, Caption As String, DataType As Type, Value As Object, SearchType As SearchTypeEnum, FieldName As String)
