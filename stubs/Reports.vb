@@ -37,7 +37,7 @@ Namespace TORTERIO.BLL.DRARALIO
         Private ReadOnly m_Connection As DbConnection
         Private ReadOnly lstReports As New ListBox With {.Dock = DockStyle.Left, .Width = 200}
         Private ReadOnly lstParameters As New ListBox With {.Dock = DockStyle.Top, .Height = 60}
-        Private ReadOnly grdData As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True}
+        Private ReadOnly grdData As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False}
         Private ReadOnly panButtons As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 32}
 
         Public ReadOnly Property ID As Guid = Guid.NewGuid
