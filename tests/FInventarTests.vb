@@ -2,8 +2,6 @@
 Public Class FInventarTests
     Inherits TestHost
 
-    Private ReadOnly ThisYear As Integer = Now.Year
-
     Public Sub New()
         Sql("insert into t_liegenschaft values ('100001','Amt','BH Nord','Hauptstr.','1','4020','Linz')")
         Sql($"insert into t_liegenschaft_inventarisierung(liegid,jahr,quartal,nameid,abschluss,leermeldung,persname,pnr) values

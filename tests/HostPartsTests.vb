@@ -10,7 +10,6 @@ Imports TORTERIO.XMLStructure
 Public Class HostPartsTests
     Inherits TestHost
 
-    Private ReadOnly ThisYear As Integer = Now.Year
     Private ReadOnly Reports As String = Path.Combine(Path.GetTempPath(), "garlaren-reports")
 
     Public Sub New()

@@ -2,8 +2,6 @@
 Public Class ListTests
     Inherits TestHost
 
-    Private ReadOnly ThisYear As Integer = Now.Year
-
     Public Sub New()
         Sql("insert into t_liegenschaft values ('100001','Amt','BH Nord','Hauptstr.','1','4020','Linz'),('100002','Schule','Süd','Weg','5',null,null)")
         Sql("insert into t_objekt values ('100001','001','Garage','Hof','3')")

@@ -5,9 +5,6 @@ Imports TORTERIO.XMLStructure
 Public Class ProcessTests
     Inherits TestHost
 
-    Private ReadOnly ThisYear As Integer = Now.Year
-    Private ReadOnly ThisQuarter As Integer = (Now.Month + 2) \ 3
-
     Public Sub New()
         Sql("insert into t_liegenschaft(liegid,objekttyp,wirtschaftskoerper) values ('100001','Amt','BH Nord'),('100002','Schule','Süd')")
     End Sub

@@ -6,9 +6,6 @@ Imports TORTERIO.XMLStructure
 Public Class SearchTests
     Inherits TestHost
 
-    Private ReadOnly ThisYear As Integer = Now.Year
-    Private ReadOnly ThisQuarter As Integer = (Now.Month + 2) \ 3
-
     Public Sub New()
         VeldezaInvSearchProvider.Instance = Nothing
         Dim service As New ImmoRepMain_Service

@@ -11,6 +11,8 @@ Imports TORTERIO.XMLStructure
 Public MustInherit Class TestHost
     Implements IDisposable
 
+    Protected ReadOnly ThisYear As Integer = Now.Year
+    Protected ReadOnly ThisQuarter As Integer = (Now.Month + 2) \ 3
     Protected ReadOnly ds As New TORTERIODataSource("Host=localhost;Username=garlaren;Password=garlaren;Database=garlaren_test")
     ''' <summary>The texts of the message boxes shown, in order.</summary>
     Protected ReadOnly Messages As New List(Of String)
