@@ -74,7 +74,7 @@ Namespace TORTERIO.XMLStructure
             m_Connection.Close()
         End Sub
 
-        Public Shared Function TranslateSQL(SQL As String) As String
+        Private Shared Function TranslateSQL(SQL As String) As String
             SQL = Regex.Replace(SQL, "\[(\w+)\]", """$1""")
             Return Regex.Replace(SQL, "convert\s*\(\s*nvarchar\s*,\s*([^()]+?)\s*\)", "cast($1 as varchar)", RegexOptions.IgnoreCase)
         End Function
