@@ -31,6 +31,49 @@ Namespace TORTERIO
             End Function
         End Class
 
+        Private m_BoundList As ComponentModel.IBindingList
+
+        ''' <summary>Windows binds the grid's columns anew when the bound list gains or loses a
+        ''' column; Mono only refills the rows, and a grid column added before its DataColumn stays
+        ''' empty. The grid is bound anew here, as on Windows.</summary>
+        Protected Overrides Sub OnDataSourceChanged(e As EventArgs)
+            If m_BoundList IsNot Nothing Then RemoveHandler m_BoundList.ListChanged, AddressOf BoundListChanged
+            m_BoundList = TryCast(ListBindingHelper.GetList(DataSource), ComponentModel.IBindingList)
+            If m_BoundList IsNot Nothing Then AddHandler m_BoundList.ListChanged, AddressOf BoundListChanged
+            MyBase.OnDataSourceChanged(e)
+        End Sub
+
+        Private Sub BoundListChanged(sender As Object, e As ComponentModel.ListChangedEventArgs)
+            If e.ListChangedType = ComponentModel.ListChangedType.PropertyDescriptorAdded OrElse e.ListChangedType = ComponentModel.ListChangedType.PropertyDescriptorDeleted Then
+                Dim source As Object = DataSource
+                DataSource = Nothing
+                DataSource = source
+            End If
+        End Sub
+
+        Protected Overrides Function CreateRowsInstance() As DataGridViewRowCollection
+            Return New BoundRowCollection(Me)
+        End Function
+
+        ''' <summary>On Windows, removing a row of a bound grid removes its item from the bound list
+        ''' and the grid follows; Mono removes only the grid row, and the rows below it then show
+        ''' the wrong items.</summary>
+        Private Class BoundRowCollection
+            Inherits DataGridViewRowCollection
+
+            Public Sub New(Grid As DataGridView)
+                MyBase.New(Grid)
+            End Sub
+
+            Public Overrides Sub RemoveAt(index As Integer)
+                If DataGridView.DataSource Is Nothing Then
+                    MyBase.RemoveAt(index)
+                Else
+                    DirectCast(ListBindingHelper.GetList(DataGridView.DataSource), IList).RemoveAt(index)
+                End If
+            End Sub
+        End Class
+
         Private Sub CellsChanged(sender As Object, e As ComponentModel.CollectionChangeEventArgs)
             Dim cells As DataGridViewCellCollection = DirectCast(sender, DataGridViewCellCollection)
             If e.Action = ComponentModel.CollectionChangeAction.Add AndAlso cells.Count > Columns.Count Then

@@ -60,12 +60,15 @@ Public Class ListTests
         Assert.Equal("von Jahr " & ThisYear - 2, plugIn.lblJahr.Text)
         Dim quarterColumns = Function() plugIn.dgInv.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Name Like "colYear*").Select(Function(c) c.HeaderText).ToArray
         Assert.Equal({ThisYear & "-1"}, quarterColumns())
-        Dim counts = GridRows(plugIn.dgInv).Select(Function(r) r("colQuartal_" & ThisYear & "-1")).ToArray
-        Assert.Equal({2, 1}, counts)
+        ' What the quarter cells of the grid show, row by row.
+        Dim shown = Function(quarter As String) plugIn.dgInv.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("colYear" & quarter).FormattedValue)).ToArray
+        Assert.Equal({"2", "1"}, shown(ThisYear & "-1"))
         plugIn.trkYear.Value = 3
         Raise(plugIn, "trkYear_Scroll")
         Assert.Equal("von Jahr " & ThisYear - 3, plugIn.lblJahr.Text)
         Assert.Equal({ThisYear & "-1", (ThisYear - 3) & "-4"}, quarterColumns())
+        Assert.Equal({"2", "1"}, shown(ThisYear & "-1"))
+        Assert.Equal({"1", ""}, shown((ThisYear - 3) & "-4"))
     End Sub
 
     <Fact>
@@ -118,6 +121,7 @@ Public Class ListTests
         Answer(DialogResult.Yes)
         click(0)
         Assert.Equal({"Wollen Sie den Eintrag wirklich löschen?"}, Messages)
+        Assert.Equal({ThisYear & "-1.Quartal-1"}, detail.dgInventar.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(detail.colName.Index).Value)))
         Assert.Equal({1}, ds.RunQuery("select id from t_liegenschaft_inventarisierung where quartal<3").AsEnumerable.Select(Function(r) CInt(r("id"))))
         Assert.Equal({"Dach"}, ds.RunQuery("select name from t_liegenschaft_inventar_massnahme").AsEnumerable.Select(Function(r) CStr(r("name"))))
         Assert.Contains(plugIn.dgInv.Columns.Cast(Of DataGridViewColumn), Function(c) c.HeaderText = ThisYear & "-3")
