@@ -10,19 +10,13 @@ Imports TORTERIO.XMLStructure
 Public Class HostPartsTests
     Inherits TestHost
 
-    Private ReadOnly Reports As String = Path.Combine(Path.GetTempPath(), "garlaren-reports")
-
     Public Sub New()
         Sql("insert into t_liegenschaft values ('100001','Amt','BH Nord','Hauptstr.','1','4020','Linz'),('100002','Schule','Süd','Weg','5',null,null)")
         Sql("insert into t_pm_task(rkv_id,range,task,value) values ('100001','LIGINV','Required','Required')")
         Sql($"insert into t_liegenschaft_inventarisierung(liegid,jahr,quartal,nameid,abschluss) values
             ('100001-000',{ThisYear},1,1,1),('100001-000',{ThisYear},2,1,0),('100002-000',{ThisYear},2,1,0)")
-        Directory.CreateDirectory(Path.Combine(Reports, "IMOREP"))
-        File.WriteAllText(Path.Combine(Reports, "IMOREP", "Quartalsabschlüsse.sql"),
-                          "select replace(liegid,'-000','') as rkv_id, jahr from t_liegenschaft_inventarisierung where abschluss<>0 and jahr>=@startyear")
-        File.WriteAllText(Path.Combine(Reports, "IMOREP", "Inventarisierung Immobilie.sql"),
-                          "select id from t_liegenschaft_inventarisierung where id in (@inventarids)")
-        PlugInManager.ReportsPath = Reports
+        ' The reports that ship with the plug-in, copied beside the program by the build.
+        PlugInManager.ReportsPath = Path.Combine(Path.GetDirectoryName(GetType(ImmoRepMain).Assembly.Location), "reports")
     End Sub
 
     Private Function ReportWindows() As FReports()
@@ -61,7 +55,7 @@ Public Class HostPartsTests
         Dim window = ReportWindows.Single
         Assert.Equal("Quartalsabschlüsse", window.SelectedReport)
         Assert.False(window.SelectReportEnabled)
-        Assert.Equal({"100002"}, window.ReportData.AsEnumerable.Select(Function(r) CStr(r("rkv_id"))))
+        Assert.Equal({$"100002 {ThisYear} 1"}, window.ReportData.AsEnumerable.Select(Function(r) $"{r("rkv_id")} {r("jahr")} {r("quartal")}"))
     End Sub
 
     <Fact>
@@ -80,11 +74,12 @@ Public Class HostPartsTests
 
     <Fact>
     Public Sub TheRecordsReportRunsForItsIdAndLocksTheButtonUntilClosed()
+        Sql("insert into t_liegenschaft_inventar_massnahme(inventarid,name) values (2,'Dach'),(2,'Fenster'),(1,'Tor')")
         Dim f As New FInventar(ds, 2, "100001-000", "Bericht", True)
         Show(f, f).cmdReport.PerformClick()
         Dim window = ReportWindows.Single
         Assert.Equal("Inventarisierung Immobilie", window.SelectedReport)
-        Assert.Equal({2}, window.ReportData.AsEnumerable.Select(Function(r) CInt(r("id"))))
+        Assert.Equal({"2 Dach", "2 Fenster"}, window.ReportData.AsEnumerable.Select(Function(r) $"{r("id")} {r("massnahme")}"))
         Assert.False(f.cmdReport.Enabled)
         window.Close()
         Assert.True(f.cmdReport.Enabled)
