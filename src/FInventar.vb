@@ -21,7 +21,7 @@ Public Class FInventar
     Dim m_datasource As XMLStructure.TORTERIODataSource
     Dim m_InventarID As Integer ' t_liegenschaft_inventarisierung.id
     Dim m_liegid As String
-    Dim m_datatable As System.Data.DataTable
+    Dim m_datatable As New System.Data.DataTable
     Dim m_Jahr As Integer
     Dim m_Quartal As Integer
     Dim m_Uid As Integer
@@ -77,8 +77,8 @@ Public Class FInventar
     Private Sub FInventar_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' Only the first six characters of the property ID are used here. A shorter ID, or no
-            ' matching row, throws. The empty catch then skips all three loads, so the grid, year,
-            ' quarter and text fields stay unfilled.
+            ' matching row, throws. The catch then shows the error and locks the form, since the
+            ' three loads, and with them the lock of a closed record, are skipped.
             Dim SQL As String = "select wirtschaftskoerper,strasse + ' ' + hausnr + ', ' + plz + ' ' + ort as adresse from t_liegenschaft where liegid ='" & m_liegid.Substring(0, 6).Replace("'", "''") & "'"
             Dim dr As DataRow = m_datasource.RunQuery(SQL).Rows(0)
             lbNameLieg.Text = "Name der Liegenschaft: " & dr("wirtschaftskoerper").ToString
@@ -87,7 +87,9 @@ Public Class FInventar
             LoadMassnahmen()
             LoadInfo()
         Catch ex As Exception
-            'FEHLER
+            MsgBox("Fehler beim Laden der Daten!" & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fehler...")
+            panCmd.Enabled = False
+            TabPanelEnabled = False
         End Try
     End Sub
 
@@ -188,7 +190,8 @@ Public Class FInventar
         If Not m_gesperrt Then
             If m_Dirty Then
                 If MsgBox("Änderungen wurden noch nicht gespeichert. Wollen Sie die Änderungen speichern?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical) = MsgBoxResult.Yes Then
-                    SaveAenderungen()
+                    ' A failed save keeps the form open with the edits.
+                    If Not SaveAenderungen() Then Exit Sub
                 End If
                 ' The value set here replaces the button's designer DialogResult of OK. The caller
                 ' sees OK only after something was written.
@@ -202,10 +205,10 @@ Public Class FInventar
     End Sub
 
     ''' <summary>
-    ''' The form closes even when the save failed. m_Result then keeps its earlier value.
+    ''' The form stays open with the edits when the save failed.
     ''' </summary>
     Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click
-        SaveAenderungen()
+        If Not SaveAenderungen() Then Exit Sub
         DialogResult = m_Result
         Close()
     End Sub
@@ -226,9 +229,8 @@ Public Class FInventar
             End If
             If MsgBox("Wollen Sie wirklich diese Meldung als Leermeldung abschließen?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Leermeldung...") = MsgBoxResult.Yes Then
                 ' The save runs first so the person name and PNR are stored before the report is
-                ' locked. SaveAenderungen shows its own errors and returns normally, so the flags
-                ' below are still written if it failed.
-                SaveAenderungen()
+                ' locked. SaveAenderungen shows its own errors; if it failed, no flag is written.
+                If Not SaveAenderungen() Then Exit Sub
                 LeerMeldung()
                 ' Errors from LeerMeldung or Abschliessen are not caught inside them and end up in
                 ' the catch below. Then the form stays unlocked.
@@ -249,7 +251,7 @@ Public Class FInventar
                 Exit Sub
             End If
             If MsgBox("Sind Sie sicher das Sie den Bericht endgültig abschließen wollen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Abschließen...") = MsgBoxResult.Yes Then
-                SaveAenderungen()
+                If Not SaveAenderungen() Then Exit Sub
                 Abschliessen()
                 TabPanelEnabled = False
                 panCmd.Enabled = False
@@ -348,7 +350,7 @@ Public Class FInventar
         End Try
     End Sub
 
-    Private Sub SaveAenderungen()
+    Private Function SaveAenderungen() As Boolean
         Try
             BindingContext(m_datatable).EndCurrentEdit()
             For Each dr As DataRow In m_datatable.Rows
@@ -423,10 +425,13 @@ Public Class FInventar
             ' they were.
             m_Dirty = False
             m_Result = DialogResult.OK
+            Return True
         Catch ex As Exception
+            m_datasource.CloseConnection()
             MsgBox("Fehler beim Update", MsgBoxStyle.Critical, Nothing)
+            Return False
         End Try
-    End Sub
+    End Function
 
     Private Sub Abschliessen()
         ' m_Jahr and m_Quartal come from LoadJahrQuartal. If that load failed, both are still 0

@@ -136,6 +136,34 @@ Public Class FInventarTests
     End Sub
 
     <Fact>
+    Public Sub AFailedSaveNeitherFinalizesNorClosesAndKeepsTheEdits()
+        Sql("insert into t_liegenschaft_inventar_massnahme(inventarid,name,inbau) values (2,'Dach',0)")
+        Dim f = Open()
+        f.dgMassnahmen.Rows(0).Cells(f.colName.Index).Value = New String("D"c, 51)
+        Answer(DialogResult.Yes)
+        f.cmdAbschluss.PerformClick()
+        f.cmdSave.PerformClick()
+        Answer(DialogResult.Yes)
+        f.cmdClose.PerformClick()
+        Assert.Equal({"Sind Sie sicher das Sie den Bericht endgültig abschließen wollen?", "Fehler beim Update", "Fehler beim Update",
+                      "Änderungen wurden noch nicht gespeichert. Wollen Sie die Änderungen speichern?", "Fehler beim Update"}, Messages)
+        Assert.Equal(0L, Scalar("select count(*) from t_liegenschaft_inventarisierung where abschluss<>0 and id=2"))
+        Assert.True(f.panCmd.Enabled AndAlso f.Visible)
+        Assert.Equal(51, CStr(f.dgMassnahmen.Rows(0).Cells(f.colName.Index).Value).Length)
+    End Sub
+
+    <Fact>
+    Public Sub ARecordThatCannotLoadSaysSoStaysLockedAndCloses()
+        Sql($"insert into t_liegenschaft_inventarisierung(liegid,jahr,quartal,nameid,abschluss) values ('100009-000',{ThisYear},1,1,1)")
+        Dim f As New FInventar(ds, 3, "100009-000", "Bericht", True)
+        Show(f, f)
+        Assert.StartsWith("Fehler beim Laden der Daten!", Messages.Single)
+        Assert.False(f.panCmd.Enabled)
+        f.cmdClose.PerformClick()
+        Assert.True(f.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub InfoButtonsShowTheirTexts()
         Dim f = Open()
         f.cmdInfo2.PerformClick()
