@@ -252,16 +252,19 @@ Partial Public Class ImmoRepMain
                         If dc.DataType.FullName = GetType(String).FullName Then
                             'String Spalte
                             If CompareLike Then
-                                ' Single quotes are doubled so the search text stays a literal in
-                                ' the DataView expression.
-                                sFilter &= dc.ColumnName & " Like '*" & Filter.Replace("'", "''") & "*' OR "
+                                ' Wildcards and brackets are put in brackets and single quotes
+                                ' doubled, so the search text stays a literal in the DataView
+                                ' expression.
+                                sFilter &= dc.ColumnName & " Like '*" & System.Text.RegularExpressions.Regex.Replace(Filter, "[\[\]*%]", "[$0]").Replace("'", "''") & "*' OR "
                             Else
                                 sFilter &= dc.ColumnName & " ='" & Filter.Replace("'", "''") & "' OR "
                             End If
                         Else
                             If IsNumeric(Filter) Then
                                 'Integer Spalten (schließt auch floats und decimals ein
-                                sFilter &= dc.ColumnName & " =" & Filter.Replace(",", ".").Replace("-", "") & " OR "
+                                ' IsNumeric follows the user's culture ("1.1.2026" passes in
+                                ' German), so the number is written as the expression reads it.
+                                sFilter &= dc.ColumnName & " =" & Val(Filter.Replace(",", ".").Replace("-", "")).ToString(Globalization.CultureInfo.InvariantCulture) & " OR "
                             End If
                         End If
                     End If

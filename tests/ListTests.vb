@@ -25,6 +25,7 @@ Public Class ListTests
 
     <Fact>
     Public Sub TextFilterMatchesPartOrWholeFieldAndNumbers()
+        Sql("update t_objekt set bez='Garage [*]'")
         Dim plugIn = OpenPlugIn()
         plugIn.txtFilter.Text = "Garage"
         Assert.Equal({"100001-001"}, Ids(plugIn))
@@ -38,6 +39,18 @@ Public Class ListTests
         Assert.Equal({"100001-001"}, Ids(plugIn))
         plugIn.mnuOpLike.Checked = True
         plugIn.txtFilter.Text = "it's"
+        Assert.Equal("Anzahl: 0", plugIn.lblFilter.Text)
+        ' Wildcards and brackets are searched as they are typed.
+        plugIn.txtFilter.Text = "e [*"
+        Assert.Equal({"100001-001"}, Ids(plugIn))
+        ' In German, a date passes as a number.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-AT")
+        Try
+            plugIn.txtFilter.Text = "1.1.2026"
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
         Assert.Equal("Anzahl: 0", plugIn.lblFilter.Text)
     End Sub
 
