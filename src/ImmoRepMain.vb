@@ -98,6 +98,11 @@ Partial Public Class ImmoRepMain
                Not TORTERIO.XMLStructure.XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc Is Nothing Then
                 SelectedGraphElementsChanged(TORTERIO.XMLStructure.XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc.SelectedObjects)
             End If
+        Else
+            Me.tabMain.Enabled = False
+            Me.panNoDataSource.Visible = True
+            dgInv.Visible = False
+            m_datasource = Nothing
         End If
     End Sub
 
@@ -145,6 +150,9 @@ Partial Public Class ImmoRepMain
 
     Private Sub ActiveProjectChanged(sender As Object, e As ActiveProjectChangedEventArgs)
         CheckDataSource()
+        ' The list and the detail are read again from the new project's data source.
+        m_Detail.m_ds = m_datasource
+        LoadData()
     End Sub
 
     Public Overrides Sub SelectedGraphElementsChanged(ByVal Elements As TORTERIO.TORTERIOCollections.TORTERIOHashArrayList)
@@ -160,6 +168,8 @@ Partial Public Class ImmoRepMain
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub LoadData()
+        ' Without a data source the notice of CheckDataSource shows instead.
+        If m_datasource Is Nothing Then Exit Sub
         Try
             Dim sQuery As String = ""
 

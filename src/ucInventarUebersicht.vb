@@ -12,7 +12,7 @@ Imports System.Data.SqlClient
 ''' depending on the rights passed to the constructor.
 ''' </summary>
 Public Class ucInventarUebersicht
-    Private m_ds As TORTERIODataSource
+    Friend m_ds As TORTERIODataSource
     Private m_RKVId As String
     Public Const DateTimeFormatStr As String = "yyyy"
     Public Event DataChanged As EventHandler

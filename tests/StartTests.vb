@@ -15,12 +15,32 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub UnknownDataSourceShowsTheLoadErrorAndKeepsTheWindow()
+    Public Sub UnknownDataSourceShowsTheNoticeAndKeepsTheWindow()
         Dim project As New XMLProject
         project.AddDataSource("ANDERE", ds)
         XMLProject.ActiveProject = project
         Dim plugIn = OpenPlugIn()
-        Assert.StartsWith("Fehler beim Laden der Daten!", Messages.Single)
+        Assert.Empty(Messages)
+        Assert.True(plugIn.panNoDataSource.Visible AndAlso Not plugIn.dgInv.Visible)
         Assert.True(plugIn.ContainerForm.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub AnotherActiveProjectListsItsOwnPropertiesAndRecords()
+        Sql("insert into t_liegenschaft(liegid) values ('100001'); insert into t_pm_task(rkv_id,range,task) values ('100001','LIGINV','Required')")
+        Dim plugIn = OpenPlugIn()
+        Sql("drop schema if exists other cascade; create schema other")
+        For Each table In {"t_liegenschaft", "t_objekt", "t_pm_task", "t_liegenschaft_inventarisierung"}
+            Sql($"create table other.{table} (like public.{table} including defaults)")
+        Next
+        Sql($"insert into other.t_liegenschaft(liegid) values ('200001'); insert into other.t_pm_task(rkv_id,range,task) values ('200001','LIGINV','Required');
+            insert into other.t_liegenschaft_inventarisierung(liegid,jahr,quartal,nameid) values ('200001-000',{ThisYear},1,1)")
+        Dim project As New XMLProject
+        project.AddDataSource(GarlaRen.My.MySettings.Default.DataSource, New TORTERIODataSource("Host=localhost;Username=garlaren;Password=garlaren;Database=garlaren_test;Search Path=other,public"))
+        XMLProject.ActiveProject = project
+        Assert.Equal({"200001"}, GridRows(plugIn.dgInv).Select(Function(r) CStr(r("rkv_id"))))
+        Application.DoEvents()
+        Dim detail = plugIn.splMain.Panel2.Controls.OfType(Of ucInventarUebersicht).Single
+        Assert.Equal({ThisYear & "-1.Quartal-1"}, GridRows(detail.dgInventar).Select(Function(r) CStr(r("Name"))))
     End Sub
 End Class
