@@ -239,6 +239,7 @@ Partial Class FInventar
         Me.dgMassnahmen.AllowUserToOrderColumns = True
         Me.dgMassnahmen.AllowUserToResizeRows = False
         DataGridViewCellStyle3.BackColor = System.Drawing.Color.FromArgb(CType(CType(253, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(223, Byte), Integer))
+        Me.dgMassnahmen.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle3
         Me.dgMassnahmen.BorderStyle = System.Windows.Forms.BorderStyle.None
         DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle1.BackColor = System.Drawing.Color.FromArgb(CType(CType(252, Byte), Integer), CType(CType(185, Byte), Integer), CType(CType(151, Byte), Integer))
@@ -247,6 +248,7 @@ Partial Class FInventar
         DataGridViewCellStyle1.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle1.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.dgMassnahmen.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle1
         Me.dgMassnahmen.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgMassnahmen.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colName, Me.colBau, Me.colBetrieb, Me.colAbgeschlossen, Me.colDel, Me.colautoid, Me.colFill})
         Me.tabpanMain.SetColumnSpan(Me.dgMassnahmen, 6)
@@ -257,6 +259,7 @@ Partial Class FInventar
         DataGridViewCellStyle2.SelectionBackColor = System.Drawing.Color.Khaki
         DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.ControlText
         DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.dgMassnahmen.DefaultCellStyle = DataGridViewCellStyle2
         Me.dgMassnahmen.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgMassnahmen.EnableHeadersVisualStyles = False
         Me.hlp.SetHelpKeyword(Me.dgMassnahmen, "ms-its:hilfesystem.chm::/Liegenschaftsmanagement.chm::/Liegenschaftsmanagement.htm" & _

@@ -61,6 +61,7 @@ Partial Class ucInventarUebersicht
         Me.dgInventar.AllowUserToOrderColumns = True
         Me.dgInventar.AllowUserToResizeRows = False
         DataGridViewCellStyle4.BackColor = System.Drawing.Color.FromArgb(CType(CType(253, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(223, Byte), Integer))
+        Me.dgInventar.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle4
         Me.dgInventar.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
@@ -72,6 +73,7 @@ Partial Class ucInventarUebersicht
         DataGridViewCellStyle3.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.dgInventar.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle3
         Me.dgInventar.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgInventar.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colDel, Me.colName, Me.colAbgeschlossen, Me.colLeermeldung, Me.colBetriebsinfo, Me.colAnlageninfo, Me.colautoid, Me.colFill})
         DataGridViewCellStyle5.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
@@ -81,6 +83,7 @@ Partial Class ucInventarUebersicht
         DataGridViewCellStyle5.SelectionBackColor = System.Drawing.Color.Khaki
         DataGridViewCellStyle5.SelectionForeColor = System.Drawing.SystemColors.ControlText
         DataGridViewCellStyle5.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.dgInventar.DefaultCellStyle = DataGridViewCellStyle5
         Me.dgInventar.EnableHeadersVisualStyles = False
         Me.hlp.SetHelpKeyword(Me.dgInventar, "ms-its:hilfesystem.chm::/Liegenschaftsmanagement.chm::/Liegenschaftsmanagement.h" &
         "tm#LiegImmo")
