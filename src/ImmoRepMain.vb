@@ -223,6 +223,10 @@ Partial Public Class ImmoRepMain
             'Ende Rechteprüfung
             '*************************************************
 
+            ' The column items after "Alle Felder" are built anew on each load.
+            Do While cmnuFilter.Items.Count > cmnuFilter.Items.IndexOf(mnuAllCells) + 1
+                cmnuFilter.Items.RemoveAt(cmnuFilter.Items.Count - 1)
+            Loop
             For Each ColumnI As System.Windows.Forms.DataGridViewColumn In dgInv.Columns
                 With CType(cmnuFilter.Items.Add(ColumnI.HeaderText), ToolStripMenuItem)
                     .CheckOnClick = True
@@ -641,7 +645,7 @@ Partial Public Class ImmoRepMain
                 RepUI.RunReport()
             End If
         Catch ex As Exception
-
+            MsgBox("Fehler beim Laden der Berichte!" & vbCrLf & ex.Message, MsgBoxStyle.Critical, "Fehler...")
         End Try
     End Sub
 

@@ -117,8 +117,9 @@ Public Class ucInventarUebersicht
                         ' Abschluss is checked again because the swapped cell only hides the icon.
                         ' Closed reports are never deleted.
                         If CType(dgr.DataBoundItem, DataRowView).Row("Abschluss") = 0 AndAlso MsgBox("Wollen Sie den Eintrag wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
-                            Call Me.DeleteInventar(CInt(dgr.Cells(Me.colautoid.Name).Value))
-                            Me.dgInventar.Rows.RemoveAt(e.RowIndex)
+                            If Me.DeleteInventar(CInt(dgr.Cells(Me.colautoid.Name).Value)) Then
+                                Me.dgInventar.Rows.RemoveAt(e.RowIndex)
+                            End If
                         End If
                     Case Me.colName.Name
                         With New FInventar(Me.m_ds, CInt(dgr.Cells(Me.colautoid.Name).Value), m_RKVId, CStr(dgr.Cells(Me.colName.Name).Value), Not Me.dgInventar.ReadOnly)
@@ -136,16 +137,18 @@ Public Class ucInventarUebersicht
         End Try
     End Sub
 
-    Private Sub DeleteInventar(ByVal Id As Integer)
+    Private Function DeleteInventar(ByVal Id As Integer) As Boolean
         Try
             Me.m_ds.ExcecuteNonQuery("delete from t_liegenschaft_inventarisierung where id=" & Id)
             ' Also removes the measures linked to the report through inventarid.
             Me.m_ds.ExcecuteNonQuery("delete from t_liegenschaft_inventar_massnahme where inventarid =" & Id)
             RaiseEvent DataChanged(Me, EventArgs.Empty)
+            Return True
         Catch ex As Exception
             MsgBox("Fehler beim löschen.", MsgBoxStyle.Critical)
+            Return False
         End Try
-    End Sub
+    End Function
 
     Private Sub SaveInventar()
         Try
