@@ -190,8 +190,12 @@ Public Class FInventar
         If Not m_gesperrt Then
             If m_Dirty Then
                 If MsgBox("Änderungen wurden noch nicht gespeichert. Wollen Sie die Änderungen speichern?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical) = MsgBoxResult.Yes Then
-                    ' A failed save keeps the form open with the edits.
-                    If Not SaveAenderungen() Then Exit Sub
+                    ' A failed save keeps the form open with the edits, in place of the button's
+                    ' DialogResult of OK.
+                    If Not SaveAenderungen() Then
+                        DialogResult = DialogResult.None
+                        Exit Sub
+                    End If
                 End If
                 ' The value set here replaces the button's designer DialogResult of OK. The caller
                 ' sees OK only after something was written.

@@ -149,6 +149,7 @@ Public Class FInventarTests
                       "Änderungen wurden noch nicht gespeichert. Wollen Sie die Änderungen speichern?", "Fehler beim Update"}, Messages)
         Assert.Equal(0L, Scalar("select count(*) from t_liegenschaft_inventarisierung where abschluss<>0 and id=2"))
         Assert.True(f.panCmd.Enabled AndAlso f.Visible)
+        Assert.Equal(DialogResult.None, f.DialogResult)
         Assert.Equal(51, CStr(f.dgMassnahmen.Rows(0).Cells(f.colName.Index).Value).Length)
     End Sub
 
