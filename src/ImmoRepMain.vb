@@ -60,8 +60,8 @@ Partial Public Class ImmoRepMain
         LoadHeader()
         ApplyRights()
 
-        ' Selection events stay off while the grid is bound, because m_Detail is only created at
-        ' 55 and dgInv_SelectionChanged uses it.
+        ' Selection events stay off while the grid is bound, because m_Detail is only created below
+        ' and dgInv_SelectionChanged uses it.
         m_EventsEnabled = False
         LoadData()
         m_EventsEnabled = True
@@ -361,8 +361,8 @@ Partial Public Class ImmoRepMain
                 For Each QuartalsRow As DataRow In Dt.Rows
                     Dim newDatagridViewCol As New DataGridViewTextBoxColumn
                     newDatagridViewCol.Name = "colYear" & QuartalsRow("Quartal").ToString
-                    ' The "colQuartal_" + "year-quarter" name must match the DataColumn added at
-                    ' 306 and the key built at 336. Otherwise the counts land nowhere.
+                    ' The "colQuartal_" + "year-quarter" name must match the DataColumn added below
+                    ' and the key built from the counts. Otherwise the counts land nowhere.
                     newDatagridViewCol.DataPropertyName = "colQuartal_" & QuartalsRow("Quartal")
                     newDatagridViewCol.Width = 60
                     newDatagridViewCol.HeaderText = QuartalsRow("Quartal")
@@ -394,7 +394,7 @@ Partial Public Class ImmoRepMain
                 Dim CurrentSort As String = ""
                 If DView IsNot Nothing Then CurrentSort = DView.Sort
                 ' The sort is cleared while counts are written, so edited rows do not move inside
-                ' the view. The previous sort is restored at 340.
+                ' the view. The previous sort is restored afterwards.
                 DView.Sort = ""
                 Dim RowsCache As New Dictionary(Of String, DataRow)
                 For Each rowI As DataRow In m_ObjList.Rows
@@ -590,8 +590,8 @@ Partial Public Class ImmoRepMain
             Dim reportingProperty() As String = {"000000-000-000"}
             Dim selectedObjects As String = ""
             Dim rkvids As String = ""
-            ' "-1" stands for no inventory ids. At 545 it also decides whether the quarterly
-            ' report is run directly.
+            ' "-1" stands for no inventory ids. After the window is shown it also decides whether
+            ' the quarterly report is run directly.
             Dim invIds As String = "-1"
             dgInv.EndEdit()
 
@@ -681,8 +681,8 @@ Partial Public Class ImmoRepMain
             Dim ReportWindowId As Guid = ReportWindow.ID
             If m_ReportWindows.ContainsKey(ReportWindowId) Then
                 ' Windows closed by CloseAllReportWindows carry the "IGNORE" tag. This keeps the
-                ' dictionary unchanged while it is being enumerated; it is cleared afterwards at
-                ' 602.
+                ' dictionary unchanged while it is being enumerated; CloseAllReportWindows clears it
+                ' afterwards.
                 If ReportWindow.Tag <> "IGNORE" Then m_ReportWindows.Remove(ReportWindowId)
             End If
         Catch ex As Exception
@@ -824,8 +824,8 @@ Partial Public Class ImmoRepMain
             Dim neueInvs As New List(Of VELDEZAInvEingabe)
             ' StartJahr and StartQuartal are the current year and quarter. Together with the
             ' checks below, the loops yield only the current quarter, for example quarter 2 in
-            ' May. Widening the range means changing both the start values and the upper bound at
-            ' 719.
+            ' May. Widening the range means changing both the start values and the upper bound of
+            ' the year loop.
             For i As Integer = StartJahr To Now.Year
                 For j As Integer = StartQuartal To 4
                     If i <> StartJahr OrElse j >= StartQuartal Then
@@ -942,7 +942,7 @@ Partial Public Class ImmoRepMain
             Dim ErrStr As String = Nothing
             Try
                 ' NewValue is expected as "rkvid;year;quarter". Fewer parts throw, which is caught
-                ' and reported at 855.
+                ' and reported below.
                 Dim SessionObjectSplit = e.NewValue.split(";")
                 Dim RequestedRkvId As String = SessionObjectSplit(0)
                 Dim RequestedJahr As String = SessionObjectSplit(1)
