@@ -158,7 +158,7 @@ Partial Public Class ImmoRepMain
     Public Overrides Sub SelectedGraphElementsChanged(ByVal Elements As TORTERIO.TORTERIOCollections.TORTERIOHashArrayList)
     End Sub
 
-    Private Sub UwmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub ImmoRepMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Centres the notice horizontally in panMain and vertically relative to the list tab.
         Me.panNoDataSource.Location = New Point((Me.panMain.Width / 2) - (Me.panNoDataSource.Width / 2), (Me.tpLiegList.Height / 2) - (Me.panNoDataSource.Height / 2))
     End Sub
@@ -370,11 +370,11 @@ Partial Public Class ImmoRepMain
 
                     ' Inserted before the last column, so the fill column colSpan stays rightmost.
                     dgInv.Columns.Insert(dgInv.Columns.Count - 1, newDatagridViewCol)
-                    Dim DesignColumn As New DataColumn(newDatagridViewCol.DataPropertyName, GetType(Integer))
+                    Dim QuartalColumn As New DataColumn(newDatagridViewCol.DataPropertyName, GetType(Integer))
                     ' Quarters without a closed submission stay DBNull and show as empty cells
                     ' instead of 0.
-                    DesignColumn.DefaultValue = System.DBNull.Value
-                    m_ObjList.Columns.Add(DesignColumn)
+                    QuartalColumn.DefaultValue = System.DBNull.Value
+                    m_ObjList.Columns.Add(QuartalColumn)
                 Next
 
                 'ziehe dann die inventarisierten Objekte ein und zeige an, was inventarisiert wurde
@@ -410,10 +410,10 @@ Partial Public Class ImmoRepMain
                     ' unchanged.
                     RKVId = RKVId.Replace("-000", "")
                     If RowsCache.ContainsKey(RKVId) Then
-                        Dim BodorRow As DataRow = RowsCache(RKVId)
-                        BodorRow.BeginEdit()
-                        BodorRow("colQuartal_" & RecordI("Jahr") & "-" & RecordI("Quartal")) = RecordI("anz")
-                        BodorRow.EndEdit()
+                        Dim ListRow As DataRow = RowsCache(RKVId)
+                        ListRow.BeginEdit()
+                        ListRow("colQuartal_" & RecordI("Jahr") & "-" & RecordI("Quartal")) = RecordI("anz")
+                        ListRow.EndEdit()
                     End If
                 Next
                 DView.Sort = CurrentSort
@@ -816,8 +816,8 @@ Partial Public Class ImmoRepMain
         ' Quarter of the current month by integer division: months 1 to 3 give 1, 4 to 6 give 2,
         ' 12 gives 4.
         Dim currQuartal As Integer = (Now.Month + 2) \ 3
-        Dim ReqiredTask As Integer? = TORTERIO.PM.Runtime.ClientInterface.PMClient.TaskExists(m_datasource, RKVId, PMTaskRange, PMTaskTask)
-        If ReqiredTask IsNot Nothing Then
+        Dim RequiredTask As Integer? = TORTERIO.PM.Runtime.ClientInterface.PMClient.TaskExists(m_datasource, RKVId, PMTaskRange, PMTaskTask)
+        If RequiredTask IsNot Nothing Then
             Dim BisherigeInv As List(Of VELDEZAInvEingabe) = GetSubmissions(RKVId)
             Dim StartJahr As Integer = Now.Year
             Dim StartQuartal As Integer = currQuartal
@@ -866,8 +866,7 @@ Partial Public Class ImmoRepMain
     End Sub
 
     Private Function GetSubmissions(RKVId As String) As List(Of VELDEZAInvEingabe)
-        Dim lieid As String = ""
-        lieid = RKVId
+        Dim lieid As String = RKVId
         ' A six-character id is a property, stored in the inventory table with "-000".
         If RKVId.Length = 6 Then
             lieid += "-000"
