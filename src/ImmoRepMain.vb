@@ -632,10 +632,6 @@ Partial Public Class ImmoRepMain
 
             RepUI.StartPosition = FormStartPosition.CenterScreen
             RepUI.Show()
-            '3Schritte:
-            'Jahr wählen - erledigt
-            'Quartal wählen - erledigt
-            'genau einen Bericht aussuchen - erledigt
             If rkvids = String.Empty OrElse invIds = "-1" Then
                 '1.Quartalsabschlüsse
 
