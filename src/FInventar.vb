@@ -109,9 +109,9 @@ Public Class FInventar
     Private Sub LoadMassnahmen()
         Try
             Dim SQL As String = "select * from t_liegenschaft_inventar_massnahme where inventarid=" & m_InventarID
-            Dim ds As DataTable = m_datasource.RunQuery(SQL)
-            dgMassnahmen.DataSource = ds
-            m_datatable = ds
+            Dim dt As DataTable = m_datasource.RunQuery(SQL)
+            dgMassnahmen.DataSource = dt
+            m_datatable = dt
         Catch ex As Exception
             MsgBox("Fehler beim laden der Maßnahmendaten!" & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Fehler...")
         End Try
@@ -121,9 +121,9 @@ Public Class FInventar
         Try
             Dim SQL As String = "select Betriebsinfo,SonstigeInfo,schaden,Persname,pnr,case when abschluss is null then 0 else abschluss end as abschluss," & vbNewLine
             SQL &= "case when leermeldung is null then 0 else leermeldung end as leermeldung,jahr,quartal,liegid from t_liegenschaft_inventarisierung where id = " & m_InventarID
-            Dim ds As DataTable = m_datasource.RunQuery(SQL)
-            If ds.Rows.Count > 0 Then
-                Dim dr As DataRow = ds.Rows(0)
+            Dim dtInfo As DataTable = m_datasource.RunQuery(SQL)
+            If dtInfo.Rows.Count > 0 Then
+                Dim dr As DataRow = dtInfo.Rows(0)
                 tbBetriebsInfo.Text = dr("Betriebsinfo").ToString
                 tbSonstigeInfo.Text = dr("SonstigeInfo").ToString
                 tbSchaden.Text = dr("schaden").ToString
@@ -309,9 +309,9 @@ Public Class FInventar
             End If
             ' A name may occur only once per inventory, and this is checked only on insert. If
             ' GetValue returns Nothing, the check is skipped.
-            Dim temp = m_datasource.GetValue("select Count(name) from t_liegenschaft_inventar_massnahme where name='" & tbMassnahme.Text.Replace("'", "''") & "' and inventarID=" & m_InventarID)
-            If Not temp Is Nothing Then
-                If temp > 0 Then
+            Dim sameNameCount = m_datasource.GetValue("select Count(name) from t_liegenschaft_inventar_massnahme where name='" & tbMassnahme.Text.Replace("'", "''") & "' and inventarID=" & m_InventarID)
+            If Not sameNameCount Is Nothing Then
+                If sameNameCount > 0 Then
                     MsgBox("Maßnahme bereits vorhanden. Bitte wählen Sie einen Anderen Namen aus.", MsgBoxStyle.Exclamation, Nothing)
                     Exit Sub
                 End If
@@ -320,22 +320,22 @@ Public Class FInventar
             Dim SQLoperator As String = "insert into t_liegenschaft_inventar_massnahme(inventarid,name,inbau,inbetrieb,abgeschlossen,cruid,crdat,chuid,chdat) "
             SQLoperator &= " values(" & m_InventarID & ",@name4," & iBau & ",@dtbetrieb4,@abgeschlossen4," & m_Uid & ",Getdate()," & m_Uid & ",GetDate())"
             Dim paramName As DbParameter = m_datasource.GetNewParameter("name4", tbMassnahme.Text)
-            Dim param1 As DbParameter = m_datasource.GetNewParameter("dtbetrieb4", System.DBNull.Value)
+            Dim paramBetrieb As DbParameter = m_datasource.GetNewParameter("dtbetrieb4", System.DBNull.Value)
             ' The picker always holds a date, so the text box is what marks whether a date was
             ' chosen. An empty box sends NULL, and the picker value is used only when the box has
             ' text.
             If tbBetrieb.Text <> String.Empty Then
-                param1.Value = dtpBetrieb.Value
+                paramBetrieb.Value = dtpBetrieb.Value
             End If
             ' The DbType is set after the value so that a DBNull parameter is still sent as
             ' DateTime.
-            param1.DbType = DbType.DateTime
-            Dim param As DbParameter = m_datasource.GetNewParameter("abgeschlossen4", System.DBNull.Value)
+            paramBetrieb.DbType = DbType.DateTime
+            Dim paramAbgeschlossen As DbParameter = m_datasource.GetNewParameter("abgeschlossen4", System.DBNull.Value)
             If tbAbgeschlossen.Text <> String.Empty Then
-                param.Value = dtpAbgeschlossen.Value
+                paramAbgeschlossen.Value = dtpAbgeschlossen.Value
             End If
-            param.DbType = DbType.DateTime
-            m_datasource.ExcecuteNonQuery(SQLoperator, New DbParameter() {paramName, param1, param})
+            paramAbgeschlossen.DbType = DbType.DateTime
+            m_datasource.ExcecuteNonQuery(SQLoperator, New DbParameter() {paramName, paramBetrieb, paramAbgeschlossen})
             ' OK tells the caller that data was written, even if the form is later closed without
             ' saving.
             m_Result = DialogResult.OK
@@ -476,11 +476,11 @@ Public Class FInventar
     ''' Only keyboard input marks the text as changed. Text filled in by LoadInfo never sets
     ''' m_Dirty.
     ''' </summary>
-    Private Sub tbInfo_TextChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbSonstigeInfo.KeyPress, tbBetriebsInfo.KeyPress, tbSchaden.KeyPress
+    Private Sub tbInfo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbSonstigeInfo.KeyPress, tbBetriebsInfo.KeyPress, tbSchaden.KeyPress
         m_Dirty = True
     End Sub
 
-    Private Sub cmdPersonAuswahl(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdPersAuswahl.Click
+    Private Sub cmdPersAuswahl_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdPersAuswahl.Click
         Dim ff As New TORTERIO.BLL.Forms.FIPASelect(CStr(tbPersname.Tag), 1, m_datasource, FIPASelect.FormContent.AccountantOnly, FIPASelect.FormInitialState.NoList, FIPASelect.ExternalActions.SelectAccountant)
         If ff.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
             tbPersname.Tag = ff.PNRs
@@ -572,7 +572,7 @@ Public Class FInventar
 
         ' The working width is split evenly. For example, 1920 pixels and 3 windows give 640
         ' pixels each, placed at x = 0, 640 and 1280.
-        Dim width As Integer = CInt(widthScreen / CType(CountWindows, Double))
+        Dim width As Integer = CInt(widthScreen / CountWindows)
         Dim index As Integer = 0
 
         For Each f As Form In m_ReportWindows.Values

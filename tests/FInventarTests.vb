@@ -127,7 +127,7 @@ Public Class FInventarTests
     Public Sub ClosingWithUnsavedEditsAsksToSave()
         Dim f = Open()
         f.tbSchaden.Text = "Hagel"
-        Raise(f, "tbInfo_TextChanged", New KeyPressEventArgs("l"c))
+        Raise(f, "tbInfo_KeyPress", New KeyPressEventArgs("l"c))
         Answer(DialogResult.Yes)
         f.cmdClose.PerformClick()
         Assert.Equal({"Änderungen wurden noch nicht gespeichert. Wollen Sie die Änderungen speichern?"}, Messages)
