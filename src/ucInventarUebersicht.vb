@@ -34,7 +34,7 @@ Public Class ucInventarUebersicht
         CType(Me.hlp, TORTERIO.BLL.TORTERIOHelpProvider).InitializeHelpNamespaceFromType(GetType(ImmoRepMain))
     End Sub
 
-    Private Sub FInventarUebersicht_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub ucInventarUebersicht_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' Nine years, from four back to four ahead; index 4 is the current year.
         Me.cmbQuartal.SelectedIndex = 0
         Me.cmbJahr.Items.Add(Now.Year - 4)
@@ -80,7 +80,7 @@ Public Class ucInventarUebersicht
             ' Drop any "Name" column from the query first, or adding the computed column below
             ' would fail on the duplicate name.
             If dt.Columns.Contains("Name") Then dt.Columns.Remove("Name")
-            ' Example: JAHR 2, Quartal 3, NameId 1 gives "2-3.Quartal-1".
+            ' Example: JAHR 2026, Quartal 3, NameId 1 gives "2026-3.Quartal-1".
             dt.Columns.Add("Name", GetType(String), "JAHR + '-' + Quartal + '.Quartal-' + NameId")
             dt.DefaultView.Sort = "Name DESC"
             Me.dgInventar.DataSource = dt
@@ -153,12 +153,12 @@ Public Class ucInventarUebersicht
     Private Sub SaveInventar()
         Try
             ' Next running number within property, year and quarter. Example: existing 1 and 2
-            ' give 3. With no rows, Max returns NULL, so Name is set to 1.
-            Dim Name As Object = Me.m_ds.GetValue("SELECT Max(NameId)+1 FROM T_LIEGENSCHAFT_INVENTARISIERUNG WHERE LIEGID='" & Replace(Me.m_RKVId, "'", "''") & "' AND JAHR=" & Me.cmbJahr.Text & " AND QUARTAL=" & CStr(Me.cmbQuartal.SelectedIndex + 1))
-            If IsDBNull(Name) OrElse Name Is Nothing Then Name = 1
+            ' give 3. With no rows, Max returns NULL, so NameId is set to 1.
+            Dim NameId As Object = Me.m_ds.GetValue("SELECT Max(NameId)+1 FROM T_LIEGENSCHAFT_INVENTARISIERUNG WHERE LIEGID='" & Replace(Me.m_RKVId, "'", "''") & "' AND JAHR=" & Me.cmbJahr.Text & " AND QUARTAL=" & CStr(Me.cmbQuartal.SelectedIndex + 1))
+            If IsDBNull(NameId) OrElse NameId Is Nothing Then NameId = 1
             Dim PersId As Integer = DRARALIOSecurityProvider.CurrentUser.ID
             Dim sql As String = "insert into t_liegenschaft_inventarisierung(liegid,Jahr,Quartal,NameId,Abschluss,cruid,crdat,chuid,chdat)" & vbNewLine
-            sql &= "VALUES ('" & Replace(Me.m_RKVId, "'", "''") & "'," & Me.cmbJahr.Text & "," & CStr(Me.cmbQuartal.SelectedIndex + 1) & "," & Name & ",0," & PersId & ",GetDate()," & PersId & ",GetDate() )"
+            sql &= "VALUES ('" & Replace(Me.m_RKVId, "'", "''") & "'," & Me.cmbJahr.Text & "," & CStr(Me.cmbQuartal.SelectedIndex + 1) & "," & NameId & ",0," & PersId & ",GetDate()," & PersId & ",GetDate() )"
             Me.m_ds.ExcecuteNonQuery(sql)
             RaiseEvent DataChanged(Me, EventArgs.Empty)
 
