@@ -41,7 +41,7 @@ Public Class VeldezaInvSearchProvider
         m_Name = "VeldezaInvSearchProvider"
         m_DisplayName = "Suchen in der VELDEZA Inventarisierung"
         m_Description = Me.m_DisplayName
-        m_PluginName = "ImmoReports"
+        m_PluginName = ImmoRepMain.ProvidedName
         m_PluginIcon = My.Resources.PlugInIcon
         m_SortDateColumn = "SortDate"
         m_ItemIDColumn = "ItemID"
@@ -51,37 +51,37 @@ Public Class VeldezaInvSearchProvider
     Private Sub AddParameters()
         m_Parameters = New List(Of ISearchParameter)
 
-        Dim SearchParameter1 As New SearchParameter("Quartal", "Quartal", GetType(String), "", True)
-        SearchParameter1.SQLOperand = ISearchParameter.Operand.ISH_Gleich
-        m_Parameters.Add(SearchParameter1)
+        Dim QuartalParameter As New SearchParameter("Quartal", "Quartal", GetType(String), "", True)
+        QuartalParameter.SQLOperand = ISearchParameter.Operand.ISH_Gleich
+        m_Parameters.Add(QuartalParameter)
 
-        Dim SearchParameter4 As New SearchParameter("vonJahr", "von Jahr", GetType(String), ISearchParameter.Dataxs.dcxs_Jahr, "Geben Sie ein Jahr oder $JAHR$ für das aktuelle Jahr, $VORJAHR$ für das vorherige Jahr, $NACHJAHR$ für das nächste Jahr ein", False, "jahr")
-        Dim SearchParameter5 As New SearchParameter("bisJahr", "bis Jahr", GetType(String), ISearchParameter.Dataxs.dcxs_Jahr, "Geben Sie ein Jahr oder $JAHR$ für das aktuelle Jahr, $VORJAHR$ für das vorherige Jahr, $NACHJAHR$ für das nächste Jahr ein", False, "jahr")
+        Dim VonJahrParameter As New SearchParameter("vonJahr", "von Jahr", GetType(String), ISearchParameter.Dataxs.dcxs_Jahr, "Geben Sie ein Jahr oder $JAHR$ für das aktuelle Jahr, $VORJAHR$ für das vorherige Jahr, $NACHJAHR$ für das nächste Jahr ein", False, "jahr")
+        Dim BisJahrParameter As New SearchParameter("bisJahr", "bis Jahr", GetType(String), ISearchParameter.Dataxs.dcxs_Jahr, "Geben Sie ein Jahr oder $JAHR$ für das aktuelle Jahr, $VORJAHR$ für das vorherige Jahr, $NACHJAHR$ für das nächste Jahr ein", False, "jahr")
 
         ' With these operands, both year bounds are inclusive.
-        SearchParameter4.SQLOperand = ISearchParameter.Operand.ISH_Groesser_Gleich
-        SearchParameter5.SQLOperand = ISearchParameter.Operand.ISH_Kleiner_Gleich
-        m_Parameters.Add(SearchParameter4)
-        m_Parameters.Add(SearchParameter5)
+        VonJahrParameter.SQLOperand = ISearchParameter.Operand.ISH_Groesser_Gleich
+        BisJahrParameter.SQLOperand = ISearchParameter.Operand.ISH_Kleiner_Gleich
+        m_Parameters.Add(VonJahrParameter)
+        m_Parameters.Add(BisJahrParameter)
 
-        Dim SearchParameter6 As New SearchParameter("Objekttyp", "Objekttype", GetType(String), "", True)
-        m_Parameters.Add(SearchParameter6)
+        Dim ObjekttypParameter As New SearchParameter("Objekttyp", "Objekttype", GetType(String), "", True)
+        m_Parameters.Add(ObjekttypParameter)
 
-        Dim SearchParameter7 As New SearchParameter("Wirtschaftskoerper", "Wirtschaftskörper", GetType(String), "", True)
-        m_Parameters.Add(SearchParameter7)
+        Dim WirtschaftskoerperParameter As New SearchParameter("Wirtschaftskoerper", "Wirtschaftskörper", GetType(String), "", True)
+        m_Parameters.Add(WirtschaftskoerperParameter)
 
-        Dim SearchParameter8 As New SearchParameter("BEZ", "Objektbezeichnung", GetType(String), "", True)
-        m_Parameters.Add(SearchParameter8)
+        Dim BezParameter As New SearchParameter("BEZ", "Objektbezeichnung", GetType(String), "", True)
+        m_Parameters.Add(BezParameter)
 
-        Dim SearchParameter2 As New SearchParameter(PMTaskTask, "Aufforderung", GetType(Boolean), Nothing, TORTERIO.SearchTypeEnum.ComboBox)
+        Dim RequiredParameter As New SearchParameter(PMTaskTask, "Aufforderung", GetType(Boolean), Nothing, TORTERIO.SearchTypeEnum.ComboBox)
         ' Abschluss is compared through isnull(ABSCHLUSS,0), so a missing value matches as 0.
-        Dim SearchParameter3 As New SearchParameter("ABSCHLUSS", "Abschluss", GetType(Boolean), Nothing, TORTERIO.SearchTypeEnum.ComboBox, "isnull(ABSCHLUSS,0)")
+        Dim AbschlussParameter As New SearchParameter("ABSCHLUSS", "Abschluss", GetType(Boolean), Nothing, TORTERIO.SearchTypeEnum.ComboBox, "isnull(ABSCHLUSS,0)")
 
-        SearchParameter2.SQLOperand = ISearchParameter.Operand.ISH_Gleich
-        SearchParameter3.SQLOperand = ISearchParameter.Operand.ISH_Gleich
+        RequiredParameter.SQLOperand = ISearchParameter.Operand.ISH_Gleich
+        AbschlussParameter.SQLOperand = ISearchParameter.Operand.ISH_Gleich
 
-        m_Parameters.Add(SearchParameter2)
-        m_Parameters.Add(SearchParameter3)
+        m_Parameters.Add(RequiredParameter)
+        m_Parameters.Add(AbschlussParameter)
     End Sub
 
     Overrides Function Search(ByVal Parameter As List(Of ISearchParameter)) As ISearchResultList
@@ -90,15 +90,15 @@ Public Class VeldezaInvSearchProvider
             Dim whereString As String = ""
             Dim allowedtoread As DRARALIOSecurityPolicy
             ' Version mit PlugIn Security
-            allowedtoread = DRARALIOSecurityProvider.GetInheritedSecPolicy("ImmoReports")
+            allowedtoread = DRARALIOSecurityProvider.GetInheritedSecPolicy(ImmoRepMain.ProvidedName)
             Dim pmAufgabe As Integer = -1
 
             ' Without read rights, an empty result is returned rather than Nothing.
             If allowedtoread.AllowRead = True Then
-                Dim myfunc = Function(name As String, value As Object) m_ds.GetNewParameter(name, value)
+                Dim createParameter = Function(name As String, value As Object) m_ds.GetNewParameter(name, value)
                 ' The same where string filters the database query and later the in-memory
                 ' DataView.
-                whereString = Me.GetSQLWhere(Parameter, True, myfunc).Item1
+                whereString = Me.GetSQLWhere(Parameter, True, createParameter).Item1
                 Dim dt As DataTable = Dblayer.GetSearchProviderData(m_ds, whereString)
                 If dt IsNot Nothing Then
                     Dim removers As New ArrayList
@@ -109,7 +109,7 @@ Public Class VeldezaInvSearchProvider
                         If allowedtoread.AllowRead Then
                             For Each row As DataRow In dt.Rows
                                 Try
-                                    Dim relAuthobject As DRARALIOSecurityPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend("ImmoReports", row("LIEGID"))
+                                    Dim relAuthobject As DRARALIOSecurityPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(ImmoRepMain.ProvidedName, row("LIEGID"))
                                     If relAuthobject.AllowRead = False Then
                                         removers.Add(row)
                                     End If
@@ -200,24 +200,24 @@ Public Class VeldezaInvSearchProvider
                     Next
 
                     ' durchgehen und die noch fehlenden quartale und jahre hinzufügen
-                    For Each rKVQuary As KeyValuePair(Of String, Dictionary(Of Integer, List(Of Integer))) In rowsByRKVID
+                    For Each rkvQuarters As KeyValuePair(Of String, Dictionary(Of Integer, List(Of Integer))) In rowsByRKVID
                         ' Gap filling starts at the earliest year and the earliest quarter in that
                         ' year. From the next year on, Q is reset to 1. The last year filled is
                         ' the current year, through quarter 4.
-                        Dim j As Integer = rKVQuary.Value.Keys.Min
-                        Dim Q As Integer = rKVQuary.Value(j).Min
+                        Dim j As Integer = rkvQuarters.Value.Keys.Min
+                        Dim Q As Integer = rkvQuarters.Value(j).Min
                         ' Added rows copy every value of the first row for this rkv_id. Only
                         ' SortDate, JAHR, QUARTAL and ABSCHLUSS are then overwritten.
-                        Dim refrow = dt.Select("rkv_id='" & rKVQuary.Key & "'")(0)
+                        Dim refrow = dt.Select("rkv_id='" & rkvQuarters.Key & "'")(0)
                         ' A year of 0 or less skips gap filling for this rkv_id.
-                        If j <> 0 AndAlso j > 0 Then
+                        If j > 0 Then
                             For i As Integer = j To Now.Year
-                                If Not rKVQuary.Value.ContainsKey(i) Then
-                                    rKVQuary.Value.Add(i, New List(Of Integer))
+                                If Not rkvQuarters.Value.ContainsKey(i) Then
+                                    rkvQuarters.Value.Add(i, New List(Of Integer))
                                 End If
 
                                 For qi As Integer = Q To 4
-                                    If Not rKVQuary.Value(i).Contains(qi) Then
+                                    If Not rkvQuarters.Value(i).Contains(qi) Then
 
                                         Dim r = dt.NewRow
                                         r.ItemArray = refrow.ItemArray
@@ -230,7 +230,7 @@ Public Class VeldezaInvSearchProvider
                                         toadd.Add(r)
                                         ' The quarter is marked as present so it is not added
                                         ' twice.
-                                        rKVQuary.Value(i).Add(qi)
+                                        rkvQuarters.Value(i).Add(qi)
                                     End If
                                 Next
                                 Q = 1
