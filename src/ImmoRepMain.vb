@@ -975,7 +975,7 @@ Partial Public Class ImmoRepMain
                         Me.m_Detail.dgInventar.FirstDisplayedScrollingRowIndex = BingoRow.Index
                         ' Simulates a click on the name cell of the found quarter, so the detail
                         ' control opens that submission.
-                        Me.m_Detail.dgInventar_CellContentClick(Me.m_Detail.dgInventar, New DataGridViewCellEventArgs(BingoRow.Cells(CType(Me.m_Detail.colName, DataGridViewColumn).Name).ColumnIndex, BingoRow.Index))
+                        Me.m_Detail.dgInventar_CellContentClick(Me.m_Detail.dgInventar, New DataGridViewCellEventArgs(BingoRow.Cells(Me.m_Detail.colName.Name).ColumnIndex, BingoRow.Index))
                     Else
                         ErrStr = "Das Jahr oder Quartal konnte nicht gefunden werden!"
                     End If

@@ -188,7 +188,7 @@ Public Class ucInventarUebersicht
             ' Puts back the image cell so the delete icon shows again. Its value has to be set to
             ' the column image by hand.
             Me.dgInventar.SelectedRows(0).Cells(colDel.Name) = New DataGridViewImageCell
-            CType(Me.dgInventar.SelectedRows(0).Cells(colDel.Name), DataGridViewImageCell).Value = Me.colDel.Image
+            Me.dgInventar.SelectedRows(0).Cells(colDel.Name).Value = Me.colDel.Image
             Me.dgInventar.Refresh()
         End If
 
