@@ -14,8 +14,8 @@ Public Class VeldezaInvSearchProvider
     ''' Both constants are passed to PMClient.GetTasks. PMTaskTask also names the search parameter
     ''' and the row column set to True for records that have a task.
     ''' </summary>
-    Const PMTaskRange As String = "LIGINV" ' Aufgabenbereich von PM
-    Const PMTaskTask As String = "Required" ' Aufgabe von PM
+    Const PMTaskRange As String = ImmoRepMain.PMTaskRange ' Aufgabenbereich von PM
+    Const PMTaskTask As String = ImmoRepMain.PMTaskTask ' Aufgabe von PM
 
     'Memberfelder
     Private Shared m_Instance As VeldezaInvSearchProvider
